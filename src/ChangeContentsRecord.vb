@@ -1,0 +1,13 @@
+''' <summary>
+''' Has no fields or logic, so instances carry no state beyond their type.
+''' </summary>
+Public Class ChangeContentsRecord
+
+
+    Public Sub New()
+
+    End Sub
+
+
+
+End Class

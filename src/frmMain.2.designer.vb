@@ -1,0 +1,50 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents SplitPane As System.Windows.Forms.SplitContainer
+    Friend WithEvents lstItem As Filer_2012.FilerListBox
+    Friend WithEvents lstFolder As Filer_2012.FilerListBox
+    Friend WithEvents lstDrawer As Filer_2012.FilerListBox
+    Friend WithEvents lstCabinet As Filer_2012.FilerListBox
+    Friend WithEvents tbMainMenu As System.Windows.Forms.MenuStrip
+    Friend WithEvents miFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miNewFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miOpenFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miCloseFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miSaveFileAs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents miBackupFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miCompactFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miImport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miExport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miMerge As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents miPrint As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents miQuit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miEdit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miUndo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miRedo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents miCut As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miCopy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miPaste As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miDelete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miSelectAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents miNewItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miDuplicateItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miRenameItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents miFormat As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miBold As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miItalic As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miUnderline As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miReport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miReportConfiguration As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miHelp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miHelp_Contents As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miHelp_KeyboardShortcuts As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miHelp_SearchForHelpOn As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+End Class
