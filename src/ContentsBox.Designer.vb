@@ -22,7 +22,7 @@ Partial Class ContentsBox
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.txtContents = New System.Windows.Forms.RichTextBox()
+        Me.txtContents = New Filer_2012.TextBoxWithFormatting()
         Me.SuspendLayout()
         '
         'txtContents

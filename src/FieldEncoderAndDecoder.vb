@@ -43,9 +43,9 @@ Public Class FieldEncoderAndDecoder
         ' no action
     End Sub
 
-    Public Default Property Items(ByVal Index As Integer) As FieldData
+    Public Default Property Item(ByVal Index As Integer) As FieldData
         Get
-            Items = mItems(Index)
+            Item = mItems(Index)
         End Get
         Set(ByVal Value As FieldData)
             mItems(Index) = Value

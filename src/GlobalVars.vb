@@ -12,6 +12,8 @@ Module GlobalVars
 		Lite = 1
 	End Enum
 	Public Const gcLiteLimit As Integer = 50
+	Public Const EncodedNewline As String = "<:c:r:l:f:>"
+	Public Const EncodedTab As String = "<:t:a:b:>"
 	Public Const gcProductEdition As GlobalVars.ProductEditions = GlobalVars.ProductEditions.Lite
 
 	Public Enum ProductEditions
@@ -590,6 +592,10 @@ Module GlobalVars
 
 	Function MeasureStringHeight(ByVal g As Graphics, ByVal Text As String, ByVal f As Font) As Integer
 		Return g.MeasureString(Text, f).ToSize().Height
+	End Function
+
+	Function MeasureStringWidth(ByVal g As Graphics, ByVal Text As String, ByVal f As Font) As Integer
+		Return g.MeasureString(Text, f).ToSize().Width
 	End Function
 
 	''' <summary>

@@ -48,8 +48,8 @@ Module Import
         If InStr(Text, vbTab) Then Text = Replace(Text, vbTab, "<:t:a:b:>")
         ' CRLF has to be replaced before lone CR and LF, or one CRLF would become two markers.
         If InStr(Text, vbCrLf) <> -1 Then Text = Replace(Text, vbCrLf, "<:c:r:l:f:>")
-        If InStr(Text, vbCr) <> -1 Then Text = Replace(Text, vbCr, "<:l:f:>")
-        If InStr(Text, vbLf) <> -1 Then Text = Replace(Text, vbLf, "<:c:r:>")
+        If InStr(Text, vbCr) <> -1 Then Text = Replace(Text, vbCr, "<:c:r:>")
+        If InStr(Text, vbLf) <> -1 Then Text = Replace(Text, vbLf, "<:l:f:>")
         EncodeContents = Text
     End Function
     ''' <summary>

@@ -1,5 +1,9 @@
 Partial Public Class Print
 
+    ' US letter paper, 8.5 by 11 inches, in hundredths of an inch.
+    Private Const cLetterPageHeight As Integer = 1100
+    Private Const cLetterPageWidth As Integer = 850
+
     ''' <summary>
     ''' All values are in hundredths of an inch, the same unit as the PrintDocument margins.
     ''' </summary>

@@ -126,6 +126,13 @@ Public Class SSButton
 
     End Sub
 
+    ''' <summary>
+    ''' The text and its focus outline sit inside the rounded border, 4 pixels in on each side.
+    ''' </summary>
+    Private Sub SetTextRect()
+        mTextRect = New Rectangle(4, 4, Me.ClientSize.Width - 9, Me.ClientSize.Height - 9)
+    End Sub
+
     Private Sub PaintButton()
 
         Dim p As Pen

@@ -93,6 +93,15 @@ Public Class SSGroupBox
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The caption sits 8 pixels in from the left edge, on top of the border.
+    ''' </summary>
+    Private Sub SetTextRect()
+        Dim Gr As System.Drawing.Graphics = Me.CreateGraphics
+        Dim Caption As String = Me.Text.Replace("&", "")
+        mTextRect = New System.Drawing.Rectangle(8, 0, MeasureStringWidth(Gr, Caption, Me.Font), MeasureStringHeight(Gr, Caption, Me.Font))
+    End Sub
+
     Private Sub SSGroupBox_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.GotFocus
         ' Focus goes to every TabStop child in turn, so the last one that accepts it keeps it.
         If mForwardFocus Then

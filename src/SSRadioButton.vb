@@ -151,6 +151,7 @@ Public Class SSRadioButton
     End Sub
 
     Private Sub ResizeCheckBox()
+        mTextRect = SizeToText(Me)
     End Sub
 
     Private Sub SSRadioButton_AutoSizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.AutoSizeChanged

@@ -4,9 +4,9 @@
 Public Class TemplateButtonList
     Inherits TextButtonList
 
-    Default Public Overloads ReadOnly Property Items(ByVal Index As Integer) As TemplateButton
+    Default Public Overloads ReadOnly Property Item(ByVal Index As Integer) As TemplateButton
         Get
-            Items = CType(mButtons.Items(Index), TemplateButton)
+            Item = CType(mButtons.Items(Index), TemplateButton)
         End Get
     End Property
     Public Function Add(ByVal Name As String, ByVal Location As Templates.TemplateLocations) As TemplateButton

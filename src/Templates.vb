@@ -120,7 +120,7 @@ Public Class Templates
         Return TemplateAsText
     End Function
 
-    Default Public ReadOnly Property Items(ByVal Index As Object) As Template
+    Default Public ReadOnly Property Item(ByVal Index As Object) As Template
         Get
             ' Any key that IsNumeric accepts is treated as an index, so a template named "12"
             ' cannot be looked up by name here. CInt rounds a fractional key, so "1.5" selects
@@ -385,7 +385,7 @@ Public Class Templates
             Get
                 Dim fldIndex As Integer = GetFieldIndex(Index)
                 If fldIndex <> -1 Then
-                    Return Me.Fields.Items(fldIndex)
+                    Return Me.Fields.Item(fldIndex)
                 Else
                     Return Nothing
                 End If
@@ -394,7 +394,7 @@ Public Class Templates
                 Dim fldIndex As Integer = GetFieldIndex(Index)
                 If fldIndex <> -1 Then
                     ' The setter ignores an index or name that matches no field.
-                    Me.Fields.Items(fldIndex) = value
+                    Me.Fields.Item(fldIndex) = value
                 End If
             End Set
         End Property
@@ -408,7 +408,7 @@ Public Class Templates
             ' case-sensitive, unlike TemplateFields.IndexOf.
             If i > 0 Then FieldName = FieldName.Substring(0, i)
             For j As Integer = 0 To Me.Fields.Count - 1
-                If Me.Fields.Items(j).Name = FieldName Then Return j
+                If Me.Fields.Item(j).Name = FieldName Then Return j
             Next
             Return -1
         End Function
@@ -610,8 +610,8 @@ Public Class Templates
             ' The loop runs from the end so that removing an entry does not shift the entries
             ' still to be visited.
             For i As Integer = Me.Fields.Count - 1 To 0 Step -1
-                If Me.Fields.Items(i).Deleted Then
-                    Me.Fields.Remove(Me.Fields.Items(i).Name)
+                If Me.Fields.Item(i).Deleted Then
+                    Me.Fields.Remove(Me.Fields.Item(i).Name)
                 End If
             Next
         End Sub
@@ -888,7 +888,7 @@ Public Class Templates
         End Function
 
 
-        Default Public Property Items(ByVal Index As Object) As TemplateField
+        Default Public Property Item(ByVal Index As Object) As TemplateField
             Get
                 Dim i As Integer = GetIndex(Index)
                 If i <> -1 Then

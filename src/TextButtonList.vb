@@ -330,8 +330,8 @@ Public Class TextButtonList
 
                 mButtons.Items(Index2) = Button1
                 mButtons.Items(Index1) = Button2
-                mButtons.ChangeKey(Index2, Button1.Text)
-                mButtons.ChangeKey(Index2, Button2.Text)
+                mButtons.ChangeKey(Index2, Button1.Text, True)
+                mButtons.ChangeKey(Index1, Button2.Text, True)
 
                 RenumberTextButtons()
                 Button1.Refresh()

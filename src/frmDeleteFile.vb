@@ -22,7 +22,7 @@ Public Class frmDeleteFile
         If e.KeyChar = vbCr Then
             e.Handled = True
             btnOK_Click(sender, New EventArgs)
-        ElseIf e.KeyChar = vbEscape Then
+        ElseIf e.KeyChar = ChrW(Keys.Escape) Then
             e.Handled = True
             btnCancel_Click(sender, New EventArgs)
         End If

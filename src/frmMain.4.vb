@@ -423,7 +423,7 @@ Partial Public Class frmMain
                                 End If
 
                             End If
-                            Export.WriteRecord(f, Level, Title, Contents, Template, TemplateForChildren, Created, Edited, RowID)
+                            Filer_2012.Export.WriteRecord(f, Level, Title, Contents, Template, TemplateForChildren, Created, Edited, RowID)
                             Application.DoEvents()
                         Next
                         EndProgress("Press F1 for help.")
@@ -631,7 +631,7 @@ Partial Public Class frmMain
             'Do an Export in the current DB from all if it, so that we can get an 
             'untouched backup of the current DB
             'If Errors, we won't continue.
-            If Export.ExportFile(fDB, _
+            If Filer_2012.Export.ExportFile(fDB, _
                                  fDB.FileInfo.Folder & "\" & fDB.FileInfo.NameOnly & "_merge_backup", _
                                  ".flr_export", _
                                  True, _
@@ -714,7 +714,7 @@ Partial Public Class frmMain
                             'Import that file to the destination table, leaving the 
                             'Hierarchical Structure intact when importing
 
-                            If Import.ImportFile(TempFile, _
+                            If Filer_2012.Import.ImportFile(TempFile, _
                                                  fDB, _
                                                  UndoID, _
                                                  True, _

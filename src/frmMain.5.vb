@@ -142,7 +142,7 @@ Partial Public Class frmMain
                     UndoID = fDB.Undo.GetUndoID("Restore")
 
                     ' Import the file...
-                    If Import.ImportFile(.FileName, fDB, UndoID, True, True, False, "Importing...", "Import Complete.", Nothing) Then
+                    If Filer_2012.Import.ImportFile(.FileName, fDB, UndoID, True, True, False, "Importing...", "Import Complete.", Nothing) Then
 
                         ' Clean up and show the user the results of the restore...
                         Populate(lstCabinet, 0)

@@ -757,8 +757,8 @@ Partial Public Class frmMain
         ' One-shot timer: selects the first entry of the queued list only if nothing is selected
         ' yet, then clears the queue and stops itself.
         If Not IsNothing(mQueueFirstItem) Then
-            If mQueueFirstItem.lstList.SelectedIndex = -1 Then
-                mQueueFirstItem.lstList.SelectedIndex = 0
+            If mQueueFirstItem.List.SelectedIndex = -1 Then
+                mQueueFirstItem.List.SelectedIndex = 0
             End If
             mQueueFirstItem = Nothing
         End If

@@ -49,13 +49,6 @@ Partial Public Class frmMain
     Public NavHistory As New History
     Private RptGen As New ReportGeneration
 
-    Private Enum HelpContexts
-        Open
-        [Select]
-        ReturnToDesktop
-        Edit
-    End Enum
-
     ' store titles for the 4 screens. used by GetScreenTitle()
     Private mHelpContext As HelpContexts = HelpContexts.Open
     ''' <summary>

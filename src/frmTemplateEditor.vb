@@ -414,9 +414,9 @@ Public Class frmTemplateEditor
                 fld.Refresh()
                 ' "<Edit Me>" is the placeholder LoadTemplate adds to an empty template. Its Title
                 ' row and the stored Title are set to the new name.
-                If CType(lstProperties.Fields.Item(0), UserControl).Text = "<Edit Me>" Then
+                If CType(lstProperties.Fields(0), UserControl).Text = "<Edit Me>" Then
                     'if it's a new field, update the Name and Title property values
-                    CType(lstProperties.Fields.Item(0), UserControl).Text = NewFldName
+                    CType(lstProperties.Fields(0), UserControl).Text = NewFldName
                     mTemplate.Fields.Item(lstFields.SelectedIndex).Title = NewFldName
                 End If
                 ' OriginalName keeps the name before this rename, and Renamed flags it. The

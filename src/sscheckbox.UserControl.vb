@@ -204,6 +204,10 @@ Public Class SSCheckBox
 
     End Sub
 
+    Private Sub ResizeCheckBox()
+        mTextRect = SizeToText(Me)
+    End Sub
+
     Private Sub SSCheckBox_AutoSizeChanged( _
         ByVal sender As Object, _
         ByVal e As System.EventArgs) _

@@ -103,6 +103,19 @@ Friend Module SSCommon
     End Function
 
     ''' <summary>
+    ''' For a check box or radio button: the text's rectangle to the right of the 16-pixel box,
+    ''' centred on the height. With AutoSize the control is first sized to fit box and text.
+    ''' </summary>
+    Public Function SizeToText(ByVal Ctrl As System.Windows.Forms.Control) As Rectangle
+        Dim g As Graphics = Ctrl.CreateGraphics()
+        Dim Caption As String = Ctrl.Text.Replace("&", "")
+        Dim TextWidth As Integer = MeasureStringWidth(g, Caption, Ctrl.Font) + 2
+        Dim TextHeight As Integer = MeasureStringHeight(g, Caption, Ctrl.Font)
+        If Ctrl.AutoSize Then Ctrl.Size = New Size(20 + TextWidth, Math.Max(16, TextHeight))
+        Return New Rectangle(20, (Ctrl.Height - TextHeight) \ 2, TextWidth, TextHeight)
+    End Function
+
+    ''' <summary>
     ''' Unlike GetCtrlBackColor, a non-group parent's actual BackColor is copied, and a control with
     ''' no parent is left unchanged.
     ''' </summary>

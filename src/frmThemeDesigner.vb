@@ -1,0 +1,3 @@
+Public Class frmThemeDesigner
+
+End Class
