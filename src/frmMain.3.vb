@@ -36,7 +36,7 @@ Partial Public Class frmMain
         SplitPanel2_Paint(Me, New PaintEventArgs(SplitPane.Panel2.CreateGraphics(), _
                                                  SplitPane.Panel2.ClientRectangle))
     End Sub
-    Private Sub SplitPanel1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub SplitPanel1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles SplitPane.Panel1.Paint
         With SplitPane.Panel1
             If .BackColor <> gThemeColors.DialogBackColor.Color Then .BackColor = gThemeColors.DialogBackColor.Color
             RepositionListboxes()
@@ -66,7 +66,7 @@ Partial Public Class frmMain
         Handles miRecent1.Click, miRecent2.Click, miRecent3.Click, miRecent4.Click, miRecent5.Click _
         , miRecent6.Click, miRecent7.Click, miRecent8.Click, miRecent9.Click
         SaveContents()
-        Dim method As MenuItem = DirectCast(sender, System.Windows.Forms.MenuItem)
+        Dim method As ToolStripMenuItem = DirectCast(sender, System.Windows.Forms.ToolStripMenuItem)
         Dim index As Integer
         ' The second character of the menu caption is read as the entry's 1-based number, so a
         ' caption with "3" in that position opens MRU.Path(2). Only a single digit is read, which

@@ -159,7 +159,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub ProgramResized(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ProgramResized(ByVal sender As Object, ByVal e As System.EventArgs) Handles SplitPane.Resize
         Call RepositionListboxes()
     End Sub
 
@@ -538,10 +538,22 @@ Partial Public Class frmMain
 
     End Sub
 
+    ''' <summary>
+    ''' DisableInput keeps menus, toolbar, lists and contents from taking input during a long job,
+    ''' such as writing a report; EnableInput gives it back.
+    ''' </summary>
     Public Sub EnableInput()
+        tbMainMenu.Enabled = True
+        pnlToolbar.Enabled = True
+        SplitPane.Enabled = True
+        Me.UseWaitCursor = False
     End Sub
 
     Public Sub DisableInput()
+        tbMainMenu.Enabled = False
+        pnlToolbar.Enabled = False
+        SplitPane.Enabled = False
+        Me.UseWaitCursor = True
     End Sub
 
 #End Region
