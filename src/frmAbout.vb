@@ -7,7 +7,7 @@ Public Class frmAbout
         BackColor = gThemeColors.DialogBackColor.Color
         lblName.Text = Application.ProductName
         lblEdition.Text = gcProductEdition.ToString & " Edition"
-        lblVersion.Text = "Version " & Application.ProductVersion
+        lblVersion.Text = "Version " & My.Application.Info.Version.ToString
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
