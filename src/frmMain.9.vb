@@ -43,6 +43,7 @@ Partial Public Class frmMain
 
         HideListboxes()
         DisableMenus()
+        UpdateMenuItemText()
         UpdateFont(Preferences.iFontName, Preferences.iFontSize)
         mLoaded = True
         frmMain_Resize(Me, e)
@@ -337,6 +338,9 @@ Partial Public Class frmMain
         If fDB.IsOpen Then
             UpdateUndoMenuItem(fDB.Undo)
             UpdateRedoMenuItem(fDB.Undo)
+        Else
+            tbUndo.Enabled = False
+            tbRedo.Enabled = False
         End If
     End Sub
 
