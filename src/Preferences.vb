@@ -21,7 +21,7 @@ Module Preferences
 
     Private Const OldPrefsLocation As String = "\Fabrikam Labs\Filer 4.0\Preferences.ini"
     Private Const PrefsLocation As String = "\Fabrikam Labs\NoteFiler 1\Preferences.ini"
-    Private Const PrefsPath As String = "\Fabrikam Labs\NoteFiler 1"
+    Friend Const PrefsPath As String = "\Fabrikam Labs\NoteFiler 1"
 
     Public Enum WindowStates
         Normal
