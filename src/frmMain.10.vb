@@ -89,14 +89,24 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Deletes the article and its children as one undo step; ID -1 is the current article. The
-    ''' database selects the neighbour that the GetIDAfterDelete handler chooses.
+    ''' database selects the neighbour that the GetIDAfterDelete handler chooses, and the contents
+    ''' follow it, or the parent where no neighbour is left.
     ''' </summary>
     Private Sub DeleteID(ByVal UndoID As Integer, ByVal ID As Integer)
         Dim ErrStr As String = ""
         If ID = -1 Then ID = ListboxSubs.CurrentID
         If ID <= 0 OrElse Not fDB.ArticleExists(ID) Then Exit Sub
+        Dim FilerBox As FilerListBox = ListboxSubs.FilerListBoxGivenID(ID)
+        Dim ParentID As Integer = fDB.GetParent(ID)
         fDB.DeleteArticle(ID, UndoID, True, ErrStr)
         If ErrStr <> "" Then MsgBox(ErrStr)
+        If Not IsNothing(FilerBox) AndAlso FilerBox.SelectedID() > 0 Then
+            ShowItemGivenID(FilerBox.SelectedID(), True)
+        ElseIf ParentID > 0 Then
+            ShowItemGivenID(ParentID, True)
+        Else
+            ClearAll()
+        End If
         UpdateMenuItemText()
     End Sub
 

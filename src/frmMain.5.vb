@@ -883,6 +883,8 @@ Partial Public Class frmMain
         lblForChildren.Visible = False
         lblTemplate.Visible = False
         NavHistory.Clear()
+        ' Emptying the box raised its text-changed event; an empty box is no edit to be saved.
+        mContentsChanged = False
     End Sub
 
     Private Sub txtContents_QueryDateCreated(ByVal ID As Integer, ByRef DateAsText As String) Handles txtContents.QueryDateCreated

@@ -1,0 +1,62 @@
+''' <summary>
+''' The main window as the program starts it: the file named on the command line opened, its
+''' cabinets listed, and the lists below filled as an article above is selected.
+''' </summary>
+Public Class MainWindowTests
+
+    <Fact>
+    Public Sub StartWithFileListsCabinetsAndSelectingOneFillsItsDrawers()
+        Dim Work, Projects As Integer
+        Dim FileName As String = NewSampleFile(Work, Projects)
+        Dim Main As frmMain = MainForm()
+        GlobalVars.gStartupFile = FileName
+        Try
+            If Not Main.Visible Then
+                Main.Show()
+            Else
+                If Main.fDB.IsOpen Then CallMember(Main, "CloseFile")
+                CallMember(Main, "frmMain_Load", Main, EventArgs.Empty)
+            End If
+            Assert.True(Main.fDB.IsOpen)
+            Assert.True(Main.lstCabinet.Visible)
+            Assert.True(Main.miEdit.Enabled)
+            Assert.Equal({gDefaultCabinetText, "Home", "Work"}, Labels(Main.lstCabinet))
+
+            Main.lstCabinet.SelectItem(Work)
+            Assert.Equal({"Projects"}, Labels(Main.lstDrawer))
+            Main.lstDrawer.SelectItem(Projects)
+            Assert.Equal({"Plans"}, Labels(Main.lstFolder))
+
+            ' Another cabinet empties the lists below its drawers.
+            Main.lstCabinet.SelectItem(CInt(Main.fDB.AllChildrenOfParent(0, "ID", "ORDER BY Title").Rows(0)(0)))
+            Assert.Empty(Labels(Main.lstDrawer))
+            Assert.Empty(Labels(Main.lstFolder))
+        Finally
+            GlobalVars.gStartupFile = ""
+            CallMember(Main, "CloseFile")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ListsStandTwoByTwoBesideTheContentsOrInARowOnTop()
+        Dim Work, Projects As Integer
+        Dim Main As frmMain = OpenInMainForm(NewSampleFile(Work, Projects))
+        Try
+            Preferences.iListboxesOnTop = False
+            Main.RepositionListboxes()
+            Assert.Equal(Main.lstCabinet.Top, Main.lstDrawer.Top)
+            Assert.True(Main.lstFolder.Top > Main.lstCabinet.Bottom)
+            Assert.Equal(Orientation.Vertical, Main.SplitPane.Orientation)
+
+            Preferences.iListboxesOnTop = True
+            Main.RepositionListboxes()
+            Assert.Equal(Orientation.Horizontal, Main.SplitPane.Orientation)
+            Assert.Equal(Main.lstCabinet.Top, Main.lstItem.Top)
+            Assert.True(Main.lstItem.Left > Main.lstFolder.Right)
+        Finally
+            Preferences.iListboxesOnTop = False
+            CallMember(Main, "CloseFile")
+        End Try
+    End Sub
+
+End Class
