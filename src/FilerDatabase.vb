@@ -20,7 +20,8 @@ Public Class FilerDatabase
     ''' </summary>
     Public Event GetIDAfterDelete(ByVal CurrentID As Integer, ByRef IDAfterDelete As Integer, ByRef Listbox As FilerListBox)
     ''' <summary>
-    ''' Raised after a shown article is deleted, for the list holding the children of ParentID.
+    ''' Raised before a shown article is deleted, for the list holding the children of ParentID,
+    ''' from which the article is then removed.
     ''' </summary>
     Public Event ListboxGivenParentID(ByVal ParentID As Integer, ByRef List As System.Windows.Forms.ListBox)
 
@@ -244,7 +245,7 @@ Public Class FilerDatabase
     ''' <summary>
     ''' Deletes the article and all articles below it. Each is recorded for undo, the lowest first,
     ''' so that Undo puts the article back before its children. With Show, the article leaves its
-    ''' list and the neighbour that GetIDAfterDelete names is selected.
+    ''' list and the neighbour that GetIDAfterDelete names is selected, or else its parent.
     ''' </summary>
     Public Sub DeleteArticle(ByVal ID As Integer, ByVal UndoID As Integer, ByVal Show As Boolean, ByRef ErrStr As String)
         Dim IDAfterDelete As Integer = -1
@@ -253,12 +254,15 @@ Public Class FilerDatabase
         Dim ParentID As Integer = GetParent(ID)
 
         ErrStr = ""
-        If Show Then RaiseEvent GetIDAfterDelete(ID, IDAfterDelete, FilerBox)
+        If Show Then
+            RaiseEvent GetIDAfterDelete(ID, IDAfterDelete, FilerBox)
+            ' Asked while the article is still there, so the lists still know their parents.
+            If Not IsNothing(FilerBox) Then RaiseEvent ListboxGivenParentID(ParentID, List)
+        End If
         BeginTransaction()
         DeleteTree(ID, ID, UndoID, ErrStr)
         EndTransaction()
-        If Show AndAlso Not IsNothing(FilerBox) Then
-            RaiseEvent ListboxGivenParentID(ParentID, List)
+        If Not IsNothing(FilerBox) Then
             If Not IsNothing(List) Then
                 For Each Item As FilerListBox.FilerListItem In List.Items
                     If Item.ID = ID Then
@@ -266,8 +270,13 @@ Public Class FilerDatabase
                         Exit For
                     End If
                 Next
+                FilerBox.UpdateArticleCount()
             End If
-            If IDAfterDelete <> -1 Then FilerBox.SelectItem(IDAfterDelete)
+            If IDAfterDelete <> -1 Then
+                FilerBox.SelectItem(IDAfterDelete)
+            ElseIf ParentID > 0 Then
+                frmMain.ShowItemGivenID(ParentID, True)
+            End If
         End If
     End Sub
 
