@@ -11,6 +11,19 @@ Public Class FilerDatabaseTests
         Return fDB
     End Function
 
+    ''' <summary>
+    ''' Undo (or Redo) once; with nothing recorded it would stop on a message box, so that fails first.
+    ''' </summary>
+    Private Sub UndoOnce(ByVal fDB As FilerDatabase, Optional ByVal Redo As Boolean = False)
+        If Redo Then
+            Assert.NotEqual("Can't Redo", fDB.Undo.NextRedoActionDescription())
+            fDB.Undo.Redo()
+        Else
+            Assert.NotEqual("Can't Undo", fDB.Undo.NextUndoActionDescription())
+            fDB.Undo.Undo()
+        End If
+    End Sub
+
     <Fact>
     Public Sub CreateAndReopenFile()
         Dim FileName As String = ""
@@ -52,24 +65,24 @@ Public Class FilerDatabaseTests
             Assert.False(fDB.ArticleExists(Drawer))
             Assert.False(fDB.ArticleExists(Folder))
 
-            fDB.Undo.Undo()         ' the delete: both come back as they were
+            UndoOnce(fDB)         ' the delete: both come back as they were
             Assert.Equal(Drawer, fDB.GetParent(Folder))
             Assert.Equal("{\rtf1 text}", fDB.GetContents(Drawer, ""))
-            fDB.Undo.Undo()         ' the contents
+            UndoOnce(fDB)         ' the contents
             Assert.Equal("", fDB.GetContents(Drawer, ""))
-            fDB.Undo.Undo()         ' the move
+            UndoOnce(fDB)         ' the move
             Assert.Equal(CabinetA, fDB.GetParent(Drawer))
-            fDB.Undo.Undo()         ' the rename
+            UndoOnce(fDB)         ' the rename
             Assert.Equal("Drawer", fDB.GetLabel(Drawer))
-            fDB.Undo.Undo()         ' the folder added
+            UndoOnce(fDB)         ' the folder added
             Assert.False(fDB.ArticleExists(Folder))
 
             For i As Integer = 1 To 5
-                fDB.Undo.Redo()
+                UndoOnce(fDB, True)
             Next
             Assert.False(fDB.ArticleExists(Drawer))
             Assert.False(fDB.ArticleExists(Folder))
-            fDB.Undo.Undo()
+            UndoOnce(fDB)
             Assert.Equal("Renamed", fDB.GetLabel(Drawer))
             Assert.Equal(CabinetB, fDB.GetParent(Drawer))
             Assert.Equal("Folder", fDB.GetLabel(Folder))
@@ -109,10 +122,10 @@ Public Class FilerDatabaseTests
             fDB.DeleteTemplate("Person", Templates.TemplateLocations.LocalDB, fDB.Undo.GetUndoID("Delete Template"), ErrStr)
             Assert.Null(fDB.GetTemplate("Person", Templates.TemplateLocations.LocalDB, ErrStr))
             Assert.Equal("", fDB.GetAttachedTemplate(ID))
-            fDB.Undo.Undo()
+            UndoOnce(fDB)
             Assert.Equal("Person", fDB.GetAttachedTemplate(ID))
             Assert.Equal(2, fDB.GetTemplate("Person", Templates.TemplateLocations.LocalDB, ErrStr).Fields.Count)
-            fDB.Undo.Undo()
+            UndoOnce(fDB)
             Assert.Equal("Contact", fDB.GetAttachedTemplate(ID))
 
             ' The global template is kept apart from the file: both lists show it once.
