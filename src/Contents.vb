@@ -569,8 +569,10 @@ Public Class Contents
 
             .miFont.Enabled = False
             ' At least one font is needed. With an empty list, setting SelectedIndex to 0 throws
-            ' ArgumentOutOfRangeException.
+            ' ArgumentOutOfRangeException. Showing the first font changes no editor's text.
+            moTextFormatting.IgnoreAttrChange = True
             .miFont.SelectedIndex = 0
+            moTextFormatting.IgnoreAttrChange = False
             .miFont.Enabled = True
 
             With .miFontSize

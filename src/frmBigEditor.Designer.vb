@@ -27,6 +27,7 @@ Partial Class frmBigEditor
         Me.txtContents.Caption = "Contents"
         Me.txtContents.Dock = System.Windows.Forms.DockStyle.Fill
         Me.txtContents.Name = "txtContents"
+        Me.txtContents.ShowCreateEditDates = False
         Me.txtContents.TabIndex = 0
         '
         'frmBigEditor

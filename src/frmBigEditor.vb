@@ -16,9 +16,16 @@ Public Class frmBigEditor
                 Me.StartPosition = FormStartPosition.Manual
                 Me.SetBounds(.Left, .Top, .Width, .Height)
             End If
-            If .State = Preferences.WindowStates.Maximized Then Me.WindowState = FormWindowState.Maximized
         End With
         Text_Changed = False
+    End Sub
+
+    ''' <summary>
+    ''' Maximized only once shown: a window maximized before it is shown keeps its contents laid out
+    ''' at the designed size under Mono.
+    ''' </summary>
+    Private Sub frmBigEditor_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        If Preferences.iBigEditorWindowState.State = Preferences.WindowStates.Maximized Then Me.WindowState = FormWindowState.Maximized
     End Sub
 
     Private Sub frmBigEditor_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
