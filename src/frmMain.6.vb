@@ -695,7 +695,7 @@ Partial Public Class frmMain
         Protected Overrides Sub OnRenderToolStripBackground(ByVal e As System.Windows.Forms.ToolStripRenderEventArgs)
             ' Paints the toolstrip background as a vertical gradient from a light to a darker
             ' beige. The other overrides keep the base drawing.
-            DrawGradient(e.ToolStrip.CreateGraphics, e.ToolStrip.ClientRectangle, GraphicsSubs.GraphicsGradientStyle.Vertical, Color.FromArgb(230, 230, 210), Color.FromArgb(200, 200, 180), True)
+            DrawGradient(e.Graphics, e.ToolStrip.ClientRectangle, GraphicsSubs.GraphicsGradientStyle.Vertical, Color.FromArgb(230, 230, 210), Color.FromArgb(200, 200, 180), True)
         End Sub
 
         Protected Overrides Sub OnRenderButtonBackground(ByVal e As System.Windows.Forms.ToolStripItemRenderEventArgs)

@@ -22,6 +22,7 @@ Partial Public Class frmMain
         gFilerListbox(2) = lstFolder
         gFilerListbox(3) = lstItem
         goConverter = txtConverter
+        RTF_Subs.ExtractRTFIntro()
         goReportGen = RptGen
         FilerFormat = DataFormats.GetFormat("FilerRecs")
         tbStandard.Renderer = New tbRenderer
@@ -30,6 +31,7 @@ Partial Public Class frmMain
         Next
 
         If Preferences.iIconText Then ShowToolbarText() Else HideToolbarText()
+        AddHandler Application.Idle, AddressOf Application_Idle
 
         ' A window opened for a second file keeps the default place instead of covering this one.
         If Preferences.GetIgnoreWindowSettings() Then
@@ -74,12 +76,32 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
+    ''' The dialogs end by hiding themselves. Under Mono a modal dialog that ends so, with no
+    ''' DialogResult, never raises its closed event, where Mono gives the windows below it back
+    ''' their input; so each dialog shown modally gets Cancel as its result as it hides, as a
+    ''' dialog closed by its close box has.
+    ''' </summary>
+    Private Sub Application_Idle(ByVal sender As Object, ByVal e As System.EventArgs)
+        For Each Dialog As Form In Application.OpenForms
+            If Dialog.Modal AndAlso mDialogsSeen.Add(Dialog) Then AddHandler Dialog.VisibleChanged, AddressOf Dialog_VisibleChanged
+        Next
+    End Sub
+
+    Private mDialogsSeen As New HashSet(Of Form)
+
+    Private Sub Dialog_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim Dialog As Form = DirectCast(sender, Form)
+        If Dialog.Modal AndAlso Not Dialog.Visible AndAlso Dialog.DialogResult = DialogResult.None Then Dialog.DialogResult = DialogResult.Cancel
+    End Sub
+
+    ''' <summary>
     ''' Closes the open file (which saves its contents and takes it off the open-files list) and
     ''' saves the preferences with the window's place and the recent files. Runs once.
     ''' </summary>
     Private Sub ShutDown()
         If gClosing Then Exit Sub
         gClosing = True
+        RemoveHandler Application.Idle, AddressOf Application_Idle
         If fDB.IsOpen Then CloseFile()
         Preferences.iRecentFiles = MRU.PreferencesString()
         Preferences.SavePreferences()
