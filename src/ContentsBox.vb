@@ -386,7 +386,8 @@ Public Class ContentsBox
             End If
         Else
             If RTF_Subs.IsRTF(Text) Then
-                txtContents.SelectedRtf = RTF_Subs.FixEnDashAndOther_RE_Problems(RTF_Subs.MakeRTF(Text))
+                ' The box was just cleared, so the whole text is set: Mono fails to insert RTF without text ({\rtf1 }) at the selection.
+                txtContents.Rtf = RTF_Subs.FixEnDashAndOther_RE_Problems(RTF_Subs.MakeRTF(Text))
             Else
                 txtContents.SelectedText = Text
             End If

@@ -178,7 +178,8 @@ Module Import
         retval = Replace(retval, "~i~", "\i0 ")
         retval = Replace(retval, "~U~", "\ul1 ")
         retval = Replace(retval, "~u~", "\ul0 ")
-        retval = SimpleRTF(retval)
+        ' Replace gives Nothing for empty text, so a line without contents comes here as Nothing.
+        retval = SimpleRTF(retval & "")
         '
         ' Convert the RTF fragment to an acceptable RTF control.
         '
@@ -207,6 +208,8 @@ Module Import
         ' This flag stays True until the limit message has been shown once.
         Dim SingleMaxWarningDisplayed As Boolean = True
         If Not IsNothing(mFile) Then
+            ' The first line is the format header, not an article.
+            mFile.ReadLine()
             fDB.BeginTransaction()
             While Not mFile.EndOfStream
                 Line = mFile.ReadLine()
@@ -255,7 +258,7 @@ Module Import
                 End If
             End While
             fDB.EndTransaction()
-            MsgBox("Import Complete.")
+            frmMain.SetStatusText("Import Complete.")
 
             RetVal = True
             mFile.Close()
@@ -384,7 +387,8 @@ Module Import
             ' Import templates, if any exist
             '
             Dim Templates As Templates
-            Templates = ExtractTemplatesFromTextFile(mFile)
+            ' A plain tab-separated file has no template line.
+            If Not IgnoreLevel Then Templates = ExtractTemplatesFromTextFile(mFile)
             If Not IsNothing(Templates) Then
                 ' Unless KeepTemplates is set, any template line, even an empty one, replaces all
                 ' local templates.
