@@ -43,6 +43,8 @@ Partial Public Class frmMain
             End With
         End If
 
+        ' frmMain_Resize places the split pane; anchored to nothing, Mono's layout would move it back.
+        SplitPane.Anchor = AnchorStyles.Top Or AnchorStyles.Left
         HideListboxes()
         DisableMenus()
         UpdateMenuItemText()
