@@ -423,8 +423,9 @@ Public Class Contents
         ' is sent to early and the Edit menu is disabled before
         ' we can check the contents box and changed contents
         ' There is probably a better way to do this but I lack
-        ' time right now.
-        System.Windows.Forms.Application.DoEvents()
+        ' time right now. The big editor's copy has no menu to wait for; pumping messages there
+        ' while its window closes leaves Mono's keyboard focus on no window.
+        If Not TypeOf ParentForm Is frmBigEditor Then System.Windows.Forms.Application.DoEvents()
 
         ' Only one lost-focus notification is suppressed per formatting command, because the flag
         ' is always reset below.

@@ -11,8 +11,12 @@ Public Class frmBigEditor
     End Sub
 
     Private Sub frmBigEditor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        ' A maximized window is given no place of its own: under Mono it would keep that place
+        ' with the screen's size instead of being maximized.
         With Preferences.iBigEditorWindowState
-            If .Width > 0 AndAlso .Height > 0 Then
+            If .State = Preferences.WindowStates.Maximized Then
+                Me.WindowState = FormWindowState.Maximized
+            ElseIf .Width > 0 AndAlso .Height > 0 Then
                 Me.StartPosition = FormStartPosition.Manual
                 Me.SetBounds(.Left, .Top, .Width, .Height)
             End If
@@ -21,11 +25,10 @@ Public Class frmBigEditor
     End Sub
 
     ''' <summary>
-    ''' Maximized only once shown: a window maximized before it is shown keeps its contents laid out
-    ''' at the designed size under Mono.
+    ''' Under Mono a window maximized before it is shown keeps its contents at the designed size.
     ''' </summary>
     Private Sub frmBigEditor_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
-        If Preferences.iBigEditorWindowState.State = Preferences.WindowStates.Maximized Then Me.WindowState = FormWindowState.Maximized
+        txtContents.Size = Me.ClientSize
     End Sub
 
     Private Sub frmBigEditor_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
