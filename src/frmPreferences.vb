@@ -246,7 +246,7 @@ Public Class frmPreferences
         ReDim Preserve EnumFonts(iFontsCount - 1)
 
         For i As Integer = 0 To iFontsCount - 1
-            EnumFonts(i) = iFamilies(i).Name
+            EnumFonts.SetValue(iFamilies(i).Name, i)
         Next
     End Function
 

@@ -129,9 +129,9 @@ Partial Class frmThemeDesigner
         '
         Me.btnSave.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.btnSave.IsDefault = False
-        Me.btnSave.Location = New System.Drawing.Point(108, 285)
+        Me.btnSave.Location = New System.Drawing.Point(106, 285)
         Me.btnSave.Name = "btnSave"
-        Me.btnSave.Size = New System.Drawing.Size(90, 27)
+        Me.btnSave.Size = New System.Drawing.Size(70, 27)
         Me.btnSave.TabIndex = 9
         Me.btnSave.Text = "Save"
         '
@@ -139,9 +139,9 @@ Partial Class frmThemeDesigner
         '
         Me.btnRestore.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.btnRestore.IsDefault = False
-        Me.btnRestore.Location = New System.Drawing.Point(204, 285)
+        Me.btnRestore.Location = New System.Drawing.Point(180, 285)
         Me.btnRestore.Name = "btnRestore"
-        Me.btnRestore.Size = New System.Drawing.Size(90, 27)
+        Me.btnRestore.Size = New System.Drawing.Size(70, 27)
         Me.btnRestore.TabIndex = 10
         Me.btnRestore.Text = "Restore"
         '
@@ -149,9 +149,9 @@ Partial Class frmThemeDesigner
         '
         Me.btnSaveCode.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.btnSaveCode.IsDefault = False
-        Me.btnSaveCode.Location = New System.Drawing.Point(300, 285)
+        Me.btnSaveCode.Location = New System.Drawing.Point(254, 285)
         Me.btnSaveCode.Name = "btnSaveCode"
-        Me.btnSaveCode.Size = New System.Drawing.Size(90, 27)
+        Me.btnSaveCode.Size = New System.Drawing.Size(110, 27)
         Me.btnSaveCode.TabIndex = 11
         Me.btnSaveCode.Text = "Save as Code..."
         '
