@@ -377,10 +377,14 @@ Public Class ContentsBox
             ' in it is replaced by TextFont before insertion.
             If RTF_Subs.IsRTF(Text) Then
                 goConverter.Rtf = Text
+                ' Under Mono the first SelectAll after Rtf is set selects nothing unless the caret
+                ' has been placed.
+                goConverter.SelectionStart = 0
                 goConverter.SelectAll()
                 'Protect from exceptions if TextFont is Nothing
                 If Not (TextFont Is Nothing) Then goConverter.SelectionFont = TextFont
-                txtContents.SelectedRtf = RTF_Subs.FixEnDashAndOther_RE_Problems(goConverter.SelectedRtf)
+                ' The box was just cleared, so the whole text is set, as below.
+                txtContents.Rtf = RTF_Subs.FixEnDashAndOther_RE_Problems(goConverter.SelectedRtf)
             Else
                 txtContents.SelectedText = Text
             End If

@@ -335,6 +335,7 @@ Module RTF_Subs
                 Return Replace(DefaultValue, "<backslash>n", "\par ")
             Else
                 goConverter.Rtf = FixEnDashAndOther_RE_Problems(DefaultValue)
+                goConverter.SelectionStart = 0 ' under Mono SelectAll after Rtf needs a placed caret
                 goConverter.SelectAll()
                 goConverter.SelectionFont = ForceFont
                 'the slash-n issue

@@ -642,6 +642,7 @@ Public Class ReportGeneration
                 If Not ft.Fields(FieldIndex).AllowStyledText Then
                     ' strip all attributes out of contents
                     goConverter.Rtf = RTF_Subs.FixEnDashAndOther_RE_Problems(Contents)
+                    goConverter.SelectionStart = 0 ' under Mono SelectAll after Rtf needs a placed caret
                     goConverter.SelectAll()
                     If Preferences.iUseReportOptionsFont = True Then
                         goConverter.SelectionFont = New Font(GlobalVars.goReportOpts.ContentsOptions.FontName, GlobalVars.goReportOpts.ContentsOptions.FontSize)
@@ -1194,7 +1195,7 @@ Public Class ReportGeneration
                     RTF_Subs.ResetLastFontIndex()
                     ' PreprocessRecordset may overwrite the Contents column of each row, so it
                     ' must run before WriteRTFForRecordset reads that column.
-                    PreprocessRecordset(RecordSet, sFontTable)
+                    PreprocessRecordset(RecordSet, mFontTable)
 
                     strHeader = RTF_Subs.RTFIntro
                     ' When fonts are enforced, the document default font (\deff) is set to the

@@ -8,10 +8,12 @@ Public Class frmChooseDefaultField
     Public FieldIndex As Integer = -1
 
     ''' <summary>
-    ''' Closing is cancelled and treated as OK, so the instance stays alive and FieldIndex stays
-    ''' readable.
+    ''' Closing while shown is cancelled and treated as OK, so the instance stays alive and
+    ''' FieldIndex stays readable. Once hidden it closes, which under Mono gives its owner back
+    ''' its input.
     ''' </summary>
     Private Sub frmChooseDefaultField_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+        If Not Visible Then Exit Sub
         e.Cancel = True
         btnOK_Click(Me, New System.EventArgs)
     End Sub

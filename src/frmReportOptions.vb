@@ -493,13 +493,14 @@ Public Class frmReportOptions
         End If
     End Sub
 
-    Private Sub cboHeaderFontSize_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboHeaderFontSize.TextChanged
+    ' The size lists are drop-down lists: under Mono choosing an item raises only SelectedIndexChanged.
+    Private Sub cboHeaderFontSize_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboHeaderFontSize.TextChanged, cboHeaderFontSize.SelectedIndexChanged
         If mInitializing = True Then Exit Sub
         RptOptions.HeaderFontSize = CSng(cboHeaderFontSize.Text)
     End Sub
 
     Private Sub FontSize_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboCabinetFontSize.TextChanged, _
-        cboDrawerFontSize.TextChanged, cboFolderFontSize.TextChanged, cboItemFontSize.TextChanged
+        cboDrawerFontSize.TextChanged, cboFolderFontSize.TextChanged, cboItemFontSize.TextChanged, cboCabinetFontSize.SelectedIndexChanged, cboDrawerFontSize.SelectedIndexChanged, cboFolderFontSize.SelectedIndexChanged, cboItemFontSize.SelectedIndexChanged
         If mInitializing = True Then Exit Sub
         Dim Lvl As Integer
         Lvl = GetLevel(sender)
@@ -541,7 +542,7 @@ Public Class frmReportOptions
         End If
     End Sub
 
-    Private Sub cboContentsFontSize_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboContentsFontSize.TextChanged
+    Private Sub cboContentsFontSize_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboContentsFontSize.TextChanged, cboContentsFontSize.SelectedIndexChanged
         If mInitializing = True Then Exit Sub
         RptOptions.ContentsOptions.FontSize = CSng(cboContentsFontSize.Text)
     End Sub
