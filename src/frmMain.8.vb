@@ -22,6 +22,8 @@ Partial Public Class frmMain
         End If
         timBackupTimer.Enabled = False
         ClearAll()
+        ' No article is shown now, so a file opened next loads its first article even where the IDs match.
+        txtContents.ArticleID = 0
         HideListboxes()
         DisableMenus()
         Me.Text = "NoteFiler 1.0"
@@ -163,10 +165,10 @@ Partial Public Class frmMain
         Dim FileName As String
         Dim Folder As String
         Dim NameOnly As String
-        Dim Dialog As New frmDeleteFile
         SaveContents()
         FileName = ChooseFile("Choose a NoteFiler database to delete...")
         If FileName = "" Then Exit Sub
+        Dim Dialog As New frmDeleteFile
         Dialog.infMessage.InfoText = Replace(Dialog.infMessage.InfoText, "%1", FileName)
         Dialog.ShowDialog(Me)
         If Dialog.OkayClicked Then
@@ -182,7 +184,7 @@ Partial Public Class frmMain
                 MsgBox("The file could not be deleted: " & ex.Message)
             End Try
         End If
-        Dialog.Close()
+        Dialog.Dispose()
     End Sub
 
     Private Function ChooseFile(ByVal Title As String) As String

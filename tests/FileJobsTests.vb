@@ -147,9 +147,10 @@ Public Class FileJobsTests
         Dim FileName As String = NewSampleFile(Work, Projects)
         Dim Main As frmMain = OpenInMainForm(FileName)
         Dim BackupFolder As String = Main.fDB.FileInfo.BackupFolder.Replace("\", "/")
+        ' Typed into the first cabinet, which the file shows again when it is opened.
+        Dim First As Integer = Main.txtContents.ArticleID
         Preferences.iBackupAfterClose = True
-        Main.ShowItemGivenID(Work, True)
-        Main.txtContents.SetContents(RTF_Subs.MakeRTF("typed notes"), Work, "")
+        Main.txtContents.SetContents(RTF_Subs.MakeRTF("typed notes"), First, "")
         Main.mContentsChanged = True
 
         CallMember(Main, "CloseFile")
@@ -162,11 +163,13 @@ Public Class FileJobsTests
         Assert.DoesNotContain("sample", Main.Text)
         Assert.Single(Directory.GetFiles(BackupFolder, "sample (*).flr_backup"))
 
-        Dim DB As New FilerDatabase
-        Dim ErrStr As String = ""
-        Assert.True(DB.OpenDatabase(FileName, False, ErrStr), ErrStr)
-        Assert.Contains("typed notes", DB.GetContents(Work, ""))
-        DB.CloseDatabase()
+        OpenInMainForm(FileName)
+        Try
+            Assert.Equal(First, Main.txtContents.ArticleID)
+            Assert.Contains("typed notes", Main.txtContents.GetText())
+        Finally
+            CallMember(Main, "CloseFile")
+        End Try
     End Sub
 
 End Class
