@@ -492,7 +492,7 @@ Module Import
             If Not IsNothing(DBEngine) Then
                 Database = DBEngine.OpenDatabase(FileName)
                 If Not IsNothing(Database) Then
-                    For i = 1 To Database.TableDefs.Count
+                    For i = 0 To Database.TableDefs.Count - 1
                         If Database.TableDefs.Item(i).Name = "SKY Filer" Then
                             IsFiler21DB = True
                             Exit For

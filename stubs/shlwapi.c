@@ -41,12 +41,13 @@ void ColorRGBToHLS(int rgb, int *hue, int *lum, int *sat)
     int r = rgb & 0xFF, g = (rgb >> 8) & 0xFF, b = (rgb >> 16) & 0xFF;
     int max = r > g ? (r > b ? r : b) : (g > b ? g : b);
     int min = r < g ? (r < b ? r : b) : (g < b ? g : b);
-    int sum = max + min, diff = max - min, h;
+    int sum = max + min, diff = max - min, h, rd, gd, bd;
 
     *lum = (sum * HLSMAX + RGBMAX) / (2 * RGBMAX);
     if (diff == 0) {
+        /* A grey has no hue; Windows answers 160, as for blue. */
         *sat = 0;
-        *hue = 0;
+        *hue = HLSMAX * 2 / 3;
         return;
     }
     if (*lum <= HLSMAX / 2)
@@ -54,14 +55,18 @@ void ColorRGBToHLS(int rgb, int *hue, int *lum, int *sat)
     else
         *sat = (diff * HLSMAX + (2 * RGBMAX - sum) / 2) / (2 * RGBMAX - sum);
 
+    /* Each channel's distance from the largest is rounded on its own, as Windows does. */
+    rd = ((max - r) * (HLSMAX / 6) + diff / 2) / diff;
+    gd = ((max - g) * (HLSMAX / 6) + diff / 2) / diff;
+    bd = ((max - b) * (HLSMAX / 6) + diff / 2) / diff;
     if (r == max)
-        h = ((g - b) * (HLSMAX / 6) * 2 + diff) / (2 * diff);
+        h = bd - gd;
     else if (g == max)
-        h = HLSMAX / 3 + ((b - r) * (HLSMAX / 6) * 2 + diff) / (2 * diff);
+        h = HLSMAX / 3 + rd - bd;
     else
-        h = HLSMAX * 2 / 3 + ((r - g) * (HLSMAX / 6) * 2 + diff) / (2 * diff);
+        h = HLSMAX * 2 / 3 + gd - rd;
     if (h < 0) h += HLSMAX;
-    if (h >= HLSMAX) h -= HLSMAX;
+    if (h > HLSMAX) h -= HLSMAX;
     *hue = h;
 }
 
