@@ -71,10 +71,10 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' File > Quit disposes the form without closing it, so the same work is done here.
+    ''' File > Quit disposes the form without closing it; the program ends with it.
     ''' </summary>
     Private Sub frmMain_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
-        ShutDown()
+        Application.Exit()
     End Sub
 
     ''' <summary>

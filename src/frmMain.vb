@@ -81,6 +81,9 @@ Partial Public Class frmMain
         ' Finally makes the base class release the window handle even if disposing the components
         ' throws.
         Try
+            ' File > Quit disposes the form without closing it: the file is closed and the
+            ' preferences saved while the controls are still there.
+            If disposing Then ShutDown()
             ' Managed components are disposed only on an explicit Dispose, never when called from
             ' the finalizer, where they may already be gone.
             If disposing AndAlso components IsNot Nothing Then

@@ -53,7 +53,7 @@ Public Class frmPreferences
 
         'Add the font information to a list box.
         cboFont.Items.Clear()
-        Dim colFonts() As String = Me.EnumFonts
+        Dim colFonts() As String = GlobalVars.EnumFonts
 
         For i As Integer = 0 To UBound(colFonts)
             cboFont.Items.Add(colFonts(i))
