@@ -114,7 +114,6 @@ Partial Public Class frmMain
     ''' shows these keys, which a menu item cannot take as its shortcut.
     ''' </summary>
     Private Sub frmMain_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        mShiftIsDown = e.Shift
         If e.Control AndAlso Not e.Alt Then
             Select Case e.KeyCode
                 Case Keys.OemCloseBrackets : If miFontSizeLarger.Enabled Then miFontSizeLarger.PerformClick()
