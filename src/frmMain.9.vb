@@ -22,6 +22,7 @@ Partial Public Class frmMain
         gFilerListbox(2) = lstFolder
         gFilerListbox(3) = lstItem
         goConverter = txtConverter
+        RTF_Subs.ExtractRTFIntro()
         goReportGen = RptGen
         FilerFormat = DataFormats.GetFormat("FilerRecs")
         tbStandard.Renderer = New tbRenderer
@@ -30,6 +31,7 @@ Partial Public Class frmMain
         Next
 
         If Preferences.iIconText Then ShowToolbarText() Else HideToolbarText()
+        AddHandler Application.Idle, AddressOf Application_Idle
 
         ' A window opened for a second file keeps the default place instead of covering this one.
         If Preferences.GetIgnoreWindowSettings() Then
@@ -41,6 +43,8 @@ Partial Public Class frmMain
             End With
         End If
 
+        ' frmMain_Resize places the split pane; anchored to nothing, Mono's layout would move it back.
+        SplitPane.Anchor = AnchorStyles.Top Or AnchorStyles.Left
         HideListboxes()
         DisableMenus()
         UpdateMenuItemText()
@@ -67,10 +71,29 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' File > Quit disposes the form without closing it, so the same work is done here.
+    ''' File > Quit disposes the form without closing it; the program ends with it.
     ''' </summary>
     Private Sub frmMain_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
-        ShutDown()
+        Application.Exit()
+    End Sub
+
+    ''' <summary>
+    ''' The dialogs end by hiding themselves. Under Mono a modal dialog that ends so, with no
+    ''' DialogResult, never raises its closed event, where Mono gives the windows below it back
+    ''' their input; so each dialog shown modally gets Cancel as its result as it hides, as a
+    ''' dialog closed by its close box has.
+    ''' </summary>
+    Private Sub Application_Idle(ByVal sender As Object, ByVal e As System.EventArgs)
+        For Each Dialog As Form In Application.OpenForms
+            If Dialog.Modal AndAlso mDialogsSeen.Add(Dialog) Then AddHandler Dialog.VisibleChanged, AddressOf Dialog_VisibleChanged
+        Next
+    End Sub
+
+    Private mDialogsSeen As New HashSet(Of Form)
+
+    Private Sub Dialog_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim Dialog As Form = DirectCast(sender, Form)
+        If Dialog.Modal AndAlso Not Dialog.Visible AndAlso Dialog.DialogResult = DialogResult.None Then Dialog.DialogResult = DialogResult.Cancel
     End Sub
 
     ''' <summary>
@@ -80,6 +103,7 @@ Partial Public Class frmMain
     Private Sub ShutDown()
         If gClosing Then Exit Sub
         gClosing = True
+        RemoveHandler Application.Idle, AddressOf Application_Idle
         If fDB.IsOpen Then CloseFile()
         Preferences.iRecentFiles = MRU.PreferencesString()
         Preferences.SavePreferences()
@@ -90,7 +114,6 @@ Partial Public Class frmMain
     ''' shows these keys, which a menu item cannot take as its shortcut.
     ''' </summary>
     Private Sub frmMain_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        mShiftIsDown = e.Shift
         If e.Control AndAlso Not e.Alt Then
             Select Case e.KeyCode
                 Case Keys.OemCloseBrackets : If miFontSizeLarger.Enabled Then miFontSizeLarger.PerformClick()
