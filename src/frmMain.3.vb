@@ -171,8 +171,6 @@ Partial Public Class frmMain
 
     Private Sub Quit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miQuit.Click
         SaveContents()
-        ' The file is closed while the window is still there: closing reaches the window through frmMain.
-        ShutDown()
         Me.Hide()
         Me.Dispose()
     End Sub
