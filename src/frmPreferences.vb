@@ -246,7 +246,7 @@ Public Class frmPreferences
         ReDim Preserve EnumFonts(iFontsCount - 1)
 
         For i As Integer = 0 To iFontsCount - 1
-            EnumFonts.SetValue(iFamilies(i).Name, i)
+            EnumFonts(i) = iFamilies(i).Name
         Next
     End Function
 

@@ -1,14 +1,8 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' The forms of issue 6 beneath their dialogs: the colour theme designer's save, the report
 ''' wizard's RTF file, and a template edit carried into an attached article.
 ''' </summary>
 Public Class FormsTests
-
-    Private Shared Sub CallPrivate(ByVal Target As Object, ByVal Name As String, ByVal ParamArray Args() As Object)
-        Target.GetType().GetMethod(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(Target, Args)
-    End Sub
 
     <Fact>
     Public Sub ThemeSavedUnderANameIsReadBack()
@@ -21,7 +15,7 @@ Public Class FormsTests
         ' What Save As does once the name dialog is answered.
         Dim Namer As New frmChooseThemeName
         Namer.txtThemeName.Text = "Mine"
-        CallPrivate(Namer, "btnOK_Click", Namer, EventArgs.Empty)
+        CallMember(Namer, "btnOK_Click", Namer, EventArgs.Empty)
         Assert.True(Namer.Saved)
         Dim Designer As New frmThemeDesigner
         Designer.SaveTheme(Namer.SavedThemeName)
@@ -33,6 +27,59 @@ Public Class FormsTests
         Assert.Equal(17, ReadBack.Themes(Index).ButtonFaceNormal.Hue)
         Assert.Equal(200, ReadBack.Themes(Index).DialogBackColor.Lum)
         Assert.Equal(Index, Preferences.iColorTheme)
+    End Sub
+
+    <Fact>
+    Public Sub GeneratedReportHoldsTheArticlesTitlesAndContents()
+        Dim Work, Projects As Integer
+        Dim FileName As String = NewSampleFile(Work, Projects)
+        OpenInMainForm(FileName)
+        goReportOpts.ReportScope = ReportOptions.ReportScopes.All
+        goReportOpts.IncludeContents = True
+
+        ' Finish in the wizard, where no word processor is found, as under Mono.
+        Dim Wizard As New frmReportWizard
+        Wizard.EnumAvailableWordProcessors()
+        CallMember(Wizard, "GenerateRTF")
+
+        Dim Report As String = File.ReadAllText(Path.ChangeExtension(FileName, ".rtf"))
+        For Each Text As String In {"Work", "work notes", "Projects", "projects notes", "Plans", "plans notes", "Home", "home notes"}
+            Assert.Contains(Text, Report)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub TemplateEditIsCarriedIntoTheAttachedArticle()
+        Dim Work, Projects As Integer
+        Dim Main As frmMain = OpenInMainForm(NewSampleFile(Work, Projects))
+        Dim ErrStr As String = ""
+        Dim Meeting As New Templates.Template
+        Meeting.TemplateName = "Meeting"
+        Meeting.Location = Templates.TemplateLocations.LocalDB
+        Meeting.Fields.Add("Date")
+        Meeting.Fields.Add("Notes")
+        Meeting.DefaultField = 1
+        Assert.True(Main.fDB.AddTemplate(Meeting, Templates.TemplateLocations.LocalDB, -1, ErrStr), ErrStr)
+        Assert.True(Main.AttachTemplate(Work, "Meeting", -1, ErrStr), ErrStr)
+
+        ' The template as frmTemplateEditor leaves it: Notes renamed Minutes and a field added;
+        ' then what frmTemplateManager does with an edited local template.
+        Dim Edited As Templates.Template = Main.fDB.GetTemplate("Meeting", Templates.TemplateLocations.LocalDB, ErrStr)
+        With Edited.Fields.Item(1)
+            .OriginalName = .Name
+            .Name = "Minutes"
+            .Renamed = True
+        End With
+        Edited.Fields.Add("Actions").Added = True
+        UpdateContentsWithAttachedTemplates(Main.fDB, Edited, -1)
+
+        Dim TemplateName As String = ""
+        Dim Fields As New FieldEncoderAndDecoder
+        Fields.SplitIntoFields(Main.fDB.GetContents(Work, TemplateName))
+        Assert.Equal("Meeting", TemplateName)
+        Assert.Equal(3, Fields.Count)
+        Assert.Equal({"Date", "Minutes", "Actions"}, {Fields(0).FieldName, Fields(1).FieldName, Fields(2).FieldName})
+        Assert.Contains("work notes", Fields(1).RTF)
     End Sub
 
 End Class
