@@ -315,6 +315,7 @@ Public Class ContentsBox
     End Sub
 
     Public Sub SelectAll()
+        txtContents.SelectionStart = 0 ' under Mono SelectAll from a caret at the end selects nothing
         txtContents.SelectAll()
     End Sub
 
