@@ -505,5 +505,33 @@ Module Preferences
         Public Width As Integer = -1
         Public Height As Integer = -1
         Public State As Preferences.WindowStates = WindowStates.Normal
+
+        ''' <summary>
+        ''' Puts Window where it was kept. A maximized window is given no place of its own: under
+        ''' Mono it would keep that place with the screen's size instead of being maximized.
+        ''' </summary>
+        Public Sub Place(ByVal Window As Form)
+            If State = WindowStates.Maximized Then
+                Window.WindowState = FormWindowState.Maximized
+            ElseIf Width > 0 AndAlso Height > 0 Then
+                Window.StartPosition = FormStartPosition.Manual
+                Window.SetBounds(Left, Top, Width, Height)
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' Keeps where Window stands: maximized, or its place while normal.
+        ''' </summary>
+        Public Sub Remember(ByVal Window As Form)
+            If Window.WindowState = FormWindowState.Maximized Then
+                State = WindowStates.Maximized
+            ElseIf Window.WindowState = FormWindowState.Normal Then
+                State = WindowStates.Normal
+                Top = Window.Top
+                Left = Window.Left
+                Width = Window.Width
+                Height = Window.Height
+            End If
+        End Sub
     End Class
 End Module

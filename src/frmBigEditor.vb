@@ -11,16 +11,7 @@ Public Class frmBigEditor
     End Sub
 
     Private Sub frmBigEditor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        ' A maximized window is given no place of its own: under Mono it would keep that place
-        ' with the screen's size instead of being maximized.
-        With Preferences.iBigEditorWindowState
-            If .State = Preferences.WindowStates.Maximized Then
-                Me.WindowState = FormWindowState.Maximized
-            ElseIf .Width > 0 AndAlso .Height > 0 Then
-                Me.StartPosition = FormStartPosition.Manual
-                Me.SetBounds(.Left, .Top, .Width, .Height)
-            End If
-        End With
+        Preferences.iBigEditorWindowState.Place(Me)
         Text_Changed = False
     End Sub
 
@@ -32,17 +23,7 @@ Public Class frmBigEditor
     End Sub
 
     Private Sub frmBigEditor_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        With Preferences.iBigEditorWindowState
-            If Me.WindowState = FormWindowState.Maximized Then
-                .State = Preferences.WindowStates.Maximized
-            Else
-                .State = Preferences.WindowStates.Normal
-                .Top = Me.Top
-                .Left = Me.Left
-                .Width = Me.Width
-                .Height = Me.Height
-            End If
-        End With
+        Preferences.iBigEditorWindowState.Remember(Me)
     End Sub
 
 End Class

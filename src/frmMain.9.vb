@@ -37,10 +37,7 @@ Partial Public Class frmMain
         If Preferences.GetIgnoreWindowSettings() Then
             Preferences.SetIgnoreWindowSettings(False)
         Else
-            With Preferences.iWindowState
-                If .Width > 0 AndAlso .Height > 0 Then Me.SetBounds(.Left, .Top, .Width, .Height)
-                If .State = Preferences.WindowStates.Maximized Then Me.WindowState = FormWindowState.Maximized
-            End With
+            Preferences.iWindowState.Place(Me)
         End If
 
         ' frmMain_Resize places the split pane; anchored to nothing, Mono's layout would move it back.
@@ -136,26 +133,12 @@ Partial Public Class frmMain
         Dim Top As Integer = pnlToolbar.Bottom + 12
         SplitPane.SetBounds(12, Top, Me.ClientSize.Width - 24, tbStatusBar.Top - Top - 8)
         pnlOpenFileNotice.Location = New Point((Me.ClientSize.Width - pnlOpenFileNotice.Width) \ 2, Top + 40)
-        RememberWindowState()
+        Preferences.iWindowState.Remember(Me)
         Me.Invalidate()
     End Sub
 
     Private Sub frmMain_Move(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Move
-        If mLoaded Then RememberWindowState()
-    End Sub
-
-    Private Sub RememberWindowState()
-        With Preferences.iWindowState
-            If Me.WindowState = FormWindowState.Maximized Then
-                .State = Preferences.WindowStates.Maximized
-            ElseIf Me.WindowState = FormWindowState.Normal Then
-                .State = Preferences.WindowStates.Normal
-                .Top = Me.Top
-                .Left = Me.Left
-                .Width = Me.Width
-                .Height = Me.Height
-            End If
-        End With
+        If mLoaded Then Preferences.iWindowState.Remember(Me)
     End Sub
 
     ''' <summary>
