@@ -4,21 +4,22 @@
 Partial Public Class frmMain
 
     ''' <summary>
-    ''' Asks a title with the label editor until it is accepted and not already in List. Returns ""
-    ''' when the user cancels or leaves the label empty.
+    ''' Asks a title with the label editor, starting from Label, until it is accepted and not
+    ''' already in List. Returns "" when the user cancels or leaves the label as it was.
     ''' </summary>
     Private Function AskTitle(ByVal Label As String, ByVal List As System.Windows.Forms.ListBox) As String
+        Dim Title As String
         Dim Illegal As Boolean
         Dim Note As String = ""
         Do
             frmEditTitle.SetLabel(Label)
             frmEditTitle.ShowDialog(Me)
-            If Not frmEditTitle.Accepted Then Return ""
+            If Not frmEditTitle.Accepted OrElse frmEditTitle.GetLabel() = Label Then Return ""
             Illegal = False
-            Label = ReturnVerifiedTitle(List, frmEditTitle.GetLabel(), Illegal, Note)
+            Title = ReturnVerifiedTitle(List, frmEditTitle.GetLabel(), Illegal, Note)
             If Note <> "" Then MsgBox(Note)
         Loop While Illegal
-        Return Label
+        Return Title
     End Function
 
     ''' <summary>
@@ -62,18 +63,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub RenameItem(ByVal sender As Object, ByVal e As FilerListBox.FilerListboxEventArgs)
         If e.ArticleID <= 0 OrElse IsNothing(e.Filerbox) Then Exit Sub
-        Dim OldTitle As String = fDB.GetLabel(e.ArticleID)
-        Dim Title As String
-        Dim Illegal As Boolean
-        Dim Note As String = ""
-        Do
-            frmEditTitle.SetLabel(OldTitle)
-            frmEditTitle.ShowDialog(Me)
-            If Not frmEditTitle.Accepted OrElse frmEditTitle.GetLabel() = OldTitle Then Exit Sub
-            Illegal = False
-            Title = ReturnVerifiedTitle(e.List, frmEditTitle.GetLabel(), Illegal, Note)
-            If Note <> "" Then MsgBox(Note)
-        Loop While Illegal
+        Dim Title As String = AskTitle(fDB.GetLabel(e.ArticleID), e.List)
         If Title <> "" Then RenameArticle(e.Filerbox, e.ArticleID, Title)
     End Sub
 
