@@ -418,14 +418,9 @@ Public Class Contents
     End Sub
 
     Private Sub txtContents_ContentsLostFocus(ByVal sender As Object, ByVal e As Filer_2012.ContentsBox.FilerTextboxEventArgs) Handles txtContents.ContentsLostFocus, txtTemplate.ContentsLostFocus
-        ' we have to allow processing of all events
-        ' because if we do not the DisableFormatMenuItems event
-        ' is sent to early and the Edit menu is disabled before
-        ' we can check the contents box and changed contents
-        ' There is probably a better way to do this but I lack
-        ' time right now. The big editor's copy has no menu to wait for; pumping messages there
-        ' while its window closes leaves Mono's keyboard focus on no window.
-        If Not TypeOf ParentForm Is frmBigEditor Then System.Windows.Forms.Application.DoEvents()
+        ' No messages are pumped here: the Edit and Format menus are set by the got-focus handlers
+        ' of what takes the focus, and under Mono a pump here, inside the click that took the
+        ' focus, sends that click astray (a list row not loaded, a New button left armed).
 
         ' Only one lost-focus notification is suppressed per formatting command, because the flag
         ' is always reset below.
