@@ -595,6 +595,10 @@ Public Class ContentsBox
         End Get
         Set(ByVal Value As Boolean)
             mChanged = Value
+            ' The formatting commands set this. Under Mono a change of format alone (a colour, a
+            ' style) raises no TextChanged, so it is passed on as one; not from the designers, while
+            ' the form is not yet shown.
+            If Value AndAlso ParentForm IsNot Nothing AndAlso ParentForm.Visible Then txtContents_TextChanged(txtContents, EventArgs.Empty)
         End Set
     End Property
     Public Property ArticleID() As Integer

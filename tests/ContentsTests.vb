@@ -1,0 +1,40 @@
+''' <summary>
+''' The contents' editing jobs of issue 12 that need no mouse: a font colour kept in the file once
+''' another article is shown.
+''' </summary>
+Public Class ContentsTests
+
+    ''' <summary>
+    ''' Answers the next dialog that opens: Answer runs on it, then it is closed.
+    ''' </summary>
+    Private Shared Sub AnswerNextDialog(ByVal Answer As Action(Of Form))
+        Dim Ticker As New Timer With {.Interval = 100}
+        AddHandler Ticker.Tick, Sub()
+                                    Dim Dialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(F) F.Modal)
+                                    If Dialog Is Nothing Then Exit Sub
+                                    Ticker.Stop()
+                                    Answer(Dialog)
+                                    Dialog.Close()
+                                End Sub
+        Ticker.Start()
+    End Sub
+
+    <Fact>
+    Public Sub FontColorIsSavedWithTheArticle()
+        Dim Work, Projects As Integer
+        Dim Main As frmMain = OpenInMainForm(NewSampleFile(Work, Projects))
+        Try
+            Main.ShowItemGivenID(Work, True)
+            Main.txtContents.Editor.Select(0, 4)
+            ' Format > Font Color, red chosen in the colour dialog.
+            AnswerNextDialog(Sub(Dialog) Main.dlgColor.Color = Drawing.Color.Red)
+            CallMember(Main, "miFontColor_Click", Main, EventArgs.Empty)
+
+            Main.ShowItemGivenID(Projects, True)
+            Assert.Contains("\red255\green0\blue0", Main.fDB.GetContents(Work, ""))
+        Finally
+            CallMember(Main, "CloseFile")
+        End Try
+    End Sub
+
+End Class
