@@ -415,7 +415,7 @@ Public Class ContentsBox
     ''' ends at position 0.
     ''' </summary>
     Public Function GetText() As String
-        txtContents.SelectAll()
+        SelectAll() ' the caret placed first: under Mono SelectAll from the end selects nothing
         GetText = txtContents.SelectedRtf
         'reset the selection length back to unhiliighted
         txtContents.SelectionLength = 0

@@ -1,6 +1,6 @@
 ''' <summary>
-''' The contents' editing jobs of issue 12 that need no mouse: a font colour kept in the file once
-''' another article is shown.
+''' The contents' editing jobs of issue 12 that need no mouse: a font colour and the big editor's
+''' text kept in the file once another article is shown.
 ''' </summary>
 Public Class ContentsTests
 
@@ -32,6 +32,30 @@ Public Class ContentsTests
 
             Main.ShowItemGivenID(Projects, True)
             Assert.Contains("\red255\green0\blue0", Main.fDB.GetContents(Work, ""))
+        Finally
+            CallMember(Main, "CloseFile")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub BigEditorTextIsSavedWithTheArticle()
+        Dim Work, Projects As Integer
+        Dim Main As frmMain = OpenInMainForm(NewSampleFile(Work, Projects))
+        Try
+            Main.ShowItemGivenID(Work, True)
+            ' Shift+F2 in the contents; a line typed at the end of the big editor's text, then it
+            ' is closed.
+            AnswerNextDialog(Sub(Dialog)
+                                 Dim Editor As RichTextBox = DirectCast(Dialog, frmBigEditor).txtContents.Editor
+                                 Editor.Select(Editor.TextLength, 0)
+                                 Editor.SelectedText = "big editor line"
+                             End Sub)
+            CallMember(Main.txtContents, "txtContents_KeyDown", Main.txtContents.Editor, New KeyEventArgs(Keys.F2 Or Keys.Shift))
+
+            Main.ShowItemGivenID(Projects, True)
+            Dim Saved As String = RTF_Subs.RTFToPlainText(Main.fDB.GetContents(Work, ""))
+            Assert.Contains("work notes", Saved)
+            Assert.Contains("big editor line", Saved)
         Finally
             CallMember(Main, "CloseFile")
         End Try
