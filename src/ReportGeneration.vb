@@ -676,8 +676,9 @@ Public Class ReportGeneration
                     .SelectionLength = 1
 
                     ' SelectionFont is Nothing when a selection spans more than one font; such a
-                    ' character is left as it is.
-                    If Not .SelectionFont Is Nothing Then
+                    ' character is left as it is. So is a line break: under Mono a font set on it
+                    ' reaches the next line's first character.
+                    If Not .SelectionFont Is Nothing AndAlso .SelectedText <> vbLf Then
 
                         eAttributes = .SelectionFont.Style
                         sFieldFontName = .SelectionFont.Name
@@ -711,6 +712,7 @@ Public Class ReportGeneration
                     End If
                 Next
             End If
+            .SelectionStart = 0 ' under Mono SelectAll from a caret at the end selects nothing
             .SelectAll()
 
             If GlobalVars.goReportOpts.ContentsOptions.EnforceOptions <> ReportOptions.ContentsConfig.FontEnforceOptions.DontEnforce Then

@@ -49,6 +49,38 @@ Public Class FormsTests
     End Sub
 
     <Fact>
+    Public Sub ReportWithEnforcedFontHoldsTheContentsAndTheirStyles()
+        Dim Work, Projects As Integer
+        Dim FileName As String = NewSampleFile(Work, Projects)
+        Dim Main As frmMain = OpenInMainForm(FileName)
+        Main.fDB.PutContents(Work, "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0\fs20\b Office\b0\par work notes\par}", "", -1, "")
+        goReportOpts.ReportScope = ReportOptions.ReportScopes.All
+        goReportOpts.IncludeContents = True
+        ' Report Options, Contents tab: Enforce font size and name, at 14.
+        goReportOpts.ContentsOptions.EnforceOptions = ReportOptions.ContentsConfig.FontEnforceOptions.EnforceFontNameAndSize
+        goReportOpts.ContentsOptions.FontSize = 14
+        Try
+            Dim Wizard As New frmReportWizard
+            Wizard.EnumAvailableWordProcessors()
+            CallMember(Wizard, "GenerateRTF")
+
+            Dim Report As New RichTextBox
+            Report.Rtf = File.ReadAllText(Path.ChangeExtension(FileName, ".rtf"))
+            For Each Text As String In {"Office", "work notes", "projects notes", "plans notes", "home notes"}
+                Dim At As Integer = Report.Find(Text)
+                Assert.True(At >= 0, Text & " missing")
+                ' One font over the whole text: the enforced size, bold where the article has it.
+                Report.Select(At, Text.Length)
+                Dim Font As Drawing.Font = Report.SelectionFont
+                Assert.True(Font IsNot Nothing AndAlso Font.Size = 14 AndAlso Font.Bold = (Text = "Office"), Text & " styled otherwise")
+            Next
+        Finally
+            goReportOpts.ContentsOptions.EnforceOptions = ReportOptions.ContentsConfig.FontEnforceOptions.DontEnforce
+            goReportOpts.ContentsOptions.FontSize = 10
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub TemplateEditIsCarriedIntoTheAttachedArticle()
         Dim Work, Projects As Integer
         Dim Main As frmMain = OpenInMainForm(NewSampleFile(Work, Projects))
