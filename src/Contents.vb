@@ -774,12 +774,12 @@ Public Class Contents
                 ' With no selection nothing happens, so a caret position alone cannot reset
                 ' formatting.
                 If (.SelectionLength > 0) Then
-                    GlobalVars.goConverter.Rtf = RTF_Subs.FixEnDashAndOther_RE_Problems(.SelectedRtf)
-                    ' Font and color are applied before the text is replaced, so the inserted
-                    ' plain text takes the default contents font in black.
+                    ' The selected text stays and takes the default contents font in black: under Mono
+                    ' text put in its place takes the style around it, and SelectedRtf can add a line
+                    ' break.
                     .SelectionFont = New System.Drawing.Font(GlobalVars.goReportOpts.ContentsOptions.FontName, GlobalVars.goReportOpts.ContentsOptions.FontSize, FontStyle.Regular)
                     .SelectionColor = Color.Black
-                    .SelectedText = GlobalVars.goConverter.Text
+                    Changed = True
                 End If
             End With
         End If

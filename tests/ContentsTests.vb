@@ -1,6 +1,6 @@
 ''' <summary>
-''' The contents' editing jobs of issue 12 that need no mouse: a font colour and the big editor's
-''' text kept in the file once another article is shown.
+''' The contents' editing jobs of issue 12 that need no mouse: a font colour, the big editor's
+''' text and a selection made plain kept in the file once another article is shown.
 ''' </summary>
 Public Class ContentsTests
 
@@ -56,6 +56,28 @@ Public Class ContentsTests
             Dim Saved As String = RTF_Subs.RTFToPlainText(Main.fDB.GetContents(Work, ""))
             Assert.Contains("work notes", Saved)
             Assert.Contains("big editor line", Saved)
+        Finally
+            CallMember(Main, "CloseFile")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SelectionToPlainTextKeepsTheTextWithoutItsStyle()
+        Dim Work, Projects As Integer
+        Dim Main As frmMain = OpenInMainForm(NewSampleFile(Work, Projects))
+        Try
+            Main.fDB.PutContents(Work, "{\rtf1\ansi{\fonttbl{\f0 Arial;}}\f0\fs20 Oven 220\par Chill \i 2 hours\i0 .\par}", "", -1, "")
+            Main.ShowItemGivenID(Work, True)
+            ' Format > Selection To Plain Text on the last word of the italic "2 hours".
+            Main.txtContents.Editor.Select(17, 5)
+            CallMember(Main, "miSelectionToPlainText_Click", Main, EventArgs.Empty)
+
+            Main.ShowItemGivenID(Projects, True)
+            Dim Saved As New RichTextBox
+            Saved.Rtf = Main.fDB.GetContents(Work, "")
+            Assert.Equal("Oven 220" & vbLf & "Chill 2 hours.", Saved.Text.TrimEnd(ControlChars.Lf))
+            Saved.Select(17, 5)
+            Assert.False(Saved.SelectionFont.Italic)
         Finally
             CallMember(Main, "CloseFile")
         End Try
