@@ -418,14 +418,9 @@ Public Class Contents
     End Sub
 
     Private Sub txtContents_ContentsLostFocus(ByVal sender As Object, ByVal e As Filer_2012.ContentsBox.FilerTextboxEventArgs) Handles txtContents.ContentsLostFocus, txtTemplate.ContentsLostFocus
-        ' we have to allow processing of all events
-        ' because if we do not the DisableFormatMenuItems event
-        ' is sent to early and the Edit menu is disabled before
-        ' we can check the contents box and changed contents
-        ' There is probably a better way to do this but I lack
-        ' time right now. The big editor's copy has no menu to wait for; pumping messages there
-        ' while its window closes leaves Mono's keyboard focus on no window.
-        If Not TypeOf ParentForm Is frmBigEditor Then System.Windows.Forms.Application.DoEvents()
+        ' No messages are pumped here: the Edit and Format menus are set by the got-focus handlers
+        ' of what takes the focus, and under Mono a pump here, inside the click that took the
+        ' focus, sends that click astray (a list row not loaded, a New button left armed).
 
         ' Only one lost-focus notification is suppressed per formatting command, because the flag
         ' is always reset below.
@@ -779,12 +774,12 @@ Public Class Contents
                 ' With no selection nothing happens, so a caret position alone cannot reset
                 ' formatting.
                 If (.SelectionLength > 0) Then
-                    GlobalVars.goConverter.Rtf = RTF_Subs.FixEnDashAndOther_RE_Problems(.SelectedRtf)
-                    ' Font and color are applied before the text is replaced, so the inserted
-                    ' plain text takes the default contents font in black.
+                    ' The selected text stays and takes the default contents font in black: under Mono
+                    ' text put in its place takes the style around it, and SelectedRtf can add a line
+                    ' break.
                     .SelectionFont = New System.Drawing.Font(GlobalVars.goReportOpts.ContentsOptions.FontName, GlobalVars.goReportOpts.ContentsOptions.FontSize, FontStyle.Regular)
                     .SelectionColor = Color.Black
-                    .SelectedText = GlobalVars.goConverter.Text
+                    Changed = True
                 End If
             End With
         End If

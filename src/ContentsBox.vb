@@ -415,7 +415,7 @@ Public Class ContentsBox
     ''' ends at position 0.
     ''' </summary>
     Public Function GetText() As String
-        txtContents.SelectAll()
+        SelectAll() ' the caret placed first: under Mono SelectAll from the end selects nothing
         GetText = txtContents.SelectedRtf
         'reset the selection length back to unhiliighted
         txtContents.SelectionLength = 0
@@ -595,6 +595,10 @@ Public Class ContentsBox
         End Get
         Set(ByVal Value As Boolean)
             mChanged = Value
+            ' The formatting commands set this. Under Mono a change of format alone (a colour, a
+            ' style) raises no TextChanged, so it is passed on as one; not from the designers, while
+            ' the form is not yet shown.
+            If Value AndAlso ParentForm IsNot Nothing AndAlso ParentForm.Visible Then txtContents_TextChanged(txtContents, EventArgs.Empty)
         End Set
     End Property
     Public Property ArticleID() As Integer
