@@ -271,6 +271,9 @@ Public Class ContentsBox
 
     Private Sub txtContentsRTF_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtContents.SelectionChanged
         If mContentsBoxType = ContentsBoxTypes.RTF Then
+            ' Mono's SelectionFont goes by the selection length last set in code, which a click
+            ' does not clear, and throws on an empty line; setting it afresh clears it.
+            If txtContents.SelectionLength = 0 Then txtContents.SelectionLength = 0
             ' SelectionFont is Nothing when the selection spans more than one font. No
             ' SelectionChanged is raised then, so listeners keep their last state.
             If IsNothing(txtContents.SelectionFont) Then
