@@ -724,9 +724,10 @@ Public Class Contents
             mCurEditor = GetCurrentEditor()
 
             If Not mCurEditor Is Nothing Then
-                ' Sizes below 6 are ignored.
-                If e.FontSize >= 6 Then
-                    moTextFormatting.ChangeSelectionFontSize(e.FontSize, GlobalVars.goCurStyledTextEditor, Me.tbContentsToolbar)
+                ' Sizes below 6 are ignored. The size is set in place, which under Mono raises no
+                ' TextChanged, so the change is marked as the font name's is.
+                If e.FontSize >= 6 AndAlso moTextFormatting.ChangeSelectionFontSize(e.FontSize, GlobalVars.goCurStyledTextEditor, Me.tbContentsToolbar) Then
+                    Changed = True
                 End If
             End If
         End If

@@ -14,6 +14,27 @@ Public Class TextFormatting
     ''' finish. Code reading it can tell those changes apart from the user's own.
     ''' </summary>
     Public IgnoreAttrChange As Boolean = False
+    Private mRunStart As Integer
+    Private mRunEnd As Integer
+    Private mRunFont As Font
+
+    ''' <summary>
+    ''' Gives the character at Index its new font, a run of equal fonts at a time: Mono writes a
+    ''' font set on each character alone as one-character runs, and its RTF reader drops the style
+    ''' of such a run. A call with Nothing sets the last run.
+    ''' </summary>
+    Private Sub SetFontRun(ByVal Rtb As RichTextBox, ByVal Index As Integer, ByVal NewFont As Font)
+        If Index <> mRunEnd Or Not Object.Equals(NewFont, mRunFont) Then
+            If Not mRunFont Is Nothing Then
+                Rtb.SelectionStart = mRunStart
+                Rtb.SelectionLength = mRunEnd - mRunStart
+                Rtb.SelectionFont = mRunFont
+            End If
+            mRunStart = Index
+            mRunFont = NewFont
+        End If
+        mRunEnd = Index + 1
+    End Sub
 
     Public Sub UpdateToolbarFont(ByVal FontName As String, ByVal FontSize As Single, ByVal Toolbar As ContentsToolbar)
         Dim lsSize As String
@@ -87,17 +108,13 @@ Public Class TextFormatting
 
     If Not Rtb Is Nothing Then
       liBefSelStart = Rtb.SelectionStart
-      liBefSelLength = Rtb.SelectionLength
-      ' goConverter is a shared scratch box, and its contents are replaced on every call. The
-      ' selection is copied there, so the editor changes only once, when the result is pasted
-      ' back.
-      loRtb = goConverter
-      loRtb.Text = ""
-      loRtb.SelectedRtf = FixEnDashAndOther_RE_Problems(Rtb.SelectedRtf)
-      loRtb.SelectAll()
+      liBefSelLength = Len(Rtb.SelectedText) ' Mono's SelectionLength counts a line break twice
+      ' The selection is changed in place: under Mono a round trip of its RTF through goConverter
+      ' throws, adds line breaks and drops styles.
+      loRtb = Rtb
       If loRtb.SelectionLength > 0 Then
         liStart = loRtb.SelectionStart
-        liLength = loRtb.SelectionLength
+        liLength = liBefSelLength
         ' Each character gets its own new Font so that its size and style are kept and only the
         ' name changes. The cost is one Font per character.
         For i = liStart To liStart + liLength - 1
@@ -107,15 +124,11 @@ Public Class TextFormatting
           If Not loRtb.SelectionFont Is Nothing Then
             lfSize = loRtb.SelectionFont.Size
             loStyle = loRtb.SelectionFont.Style
-            loRtb.SelectionFont = New Font(FontName, lfSize, loStyle)
+            SetFontRun(loRtb, i, New Font(FontName, lfSize, loStyle))
           End If
         Next i
-        loRtb.SelectionStart = liStart
-        loRtb.SelectionLength = liLength
+        SetFontRun(loRtb, i, Nothing)
       End If
-      ' Pasting the RTF back replaces the selection and moves the caret. Only formatting changed
-      ' and the text length did not, so the saved start and length select the same text again.
-      Rtb.SelectedRtf = goConverter.SelectedRtf
       Rtb.SelectionStart = liBefSelStart
       Rtb.SelectionLength = liBefSelLength
 
@@ -144,27 +157,22 @@ Public Class TextFormatting
 
     If Not Rtb Is Nothing Then
       liBefSelStart = Rtb.SelectionStart
-      liBefSelLength = Rtb.SelectionLength
-      loRtb = goConverter
-      loRtb.Text = ""
-      loRtb.SelectedRtf = FixEnDashAndOther_RE_Problems(Rtb.SelectedRtf)
-      loRtb.SelectAll()
+      liBefSelLength = Len(Rtb.SelectedText) ' Mono's SelectionLength counts a line break twice
+      loRtb = Rtb ' in place, as in ChangeSelectionFontName
       If loRtb.SelectionLength > 0 Then
         liStart = loRtb.SelectionStart
-        liLength = loRtb.SelectionLength
+        liLength = liBefSelLength
         For i = liStart To liStart + liLength - 1
           loRtb.SelectionStart = i
           loRtb.SelectionLength = 1
           If Not loRtb.SelectionFont Is Nothing Then
             lsName = loRtb.SelectionFont.Name
             loStyle = loRtb.SelectionFont.Style
-            loRtb.SelectionFont = New Font(lsName, FontSize, loStyle)
+            SetFontRun(loRtb, i, New Font(lsName, FontSize, loStyle))
           End If
         Next i
-        loRtb.SelectionStart = liStart
-        loRtb.SelectionLength = liLength
+        SetFontRun(loRtb, i, Nothing)
       End If
-      Rtb.SelectedRtf = FixEnDashAndOther_RE_Problems(goConverter.SelectedRtf)
       Rtb.SelectionStart = liBefSelStart
       Rtb.SelectionLength = liBefSelLength
 
@@ -201,18 +209,16 @@ Public Class TextFormatting
 
     If Not Rtb Is Nothing Then
       liBeforeSelectStart = Rtb.SelectionStart
-      liBefSelLength = Rtb.SelectionLength
-      goConverter.Text = ""
-      goConverter.SelectedRtf = FixEnDashAndOther_RE_Problems(Rtb.SelectedRtf)
-      goConverter.SelectAll()
+      liBefSelLength = Len(Rtb.SelectedText) ' Mono's SelectionLength counts a line break twice
       ToggleFontStyle = True
-      With goConverter
+      ' In place, as in ChangeSelectionFontName.
+      With Rtb
         If .SelectionLength > 0 Then
           ' The new state is decided once, from the first character with a font, and then applied
           ' to all. E.g. in "ab" with only "a" bold, toggling Bold makes both regular.
           llUnSet = True
           liStart = .SelectionStart
-          liLength = .SelectionLength
+          liLength = liBefSelLength
           For i = liStart To liStart + liLength - 1
             .SelectionStart = i
             .SelectionLength = 1
@@ -230,22 +236,19 @@ Public Class TextFormatting
               Select Case Attr
                 ' Only the toggled attribute is replaced. The other three come from each
                 ' character's own font.
-                Case FontStyle.Bold : .SelectionFont = New Font(.SelectionFont, CreateFontStyleFromAttributes(lbNewAttr, lbItalics, lbUL, lbStrikeout))
-                Case FontStyle.Italic : .SelectionFont = New Font(.SelectionFont, CreateFontStyleFromAttributes(lbBold, lbNewAttr, lbUL, lbStrikeout))
-                Case FontStyle.Underline : .SelectionFont = New Font(.SelectionFont, CreateFontStyleFromAttributes(lbBold, lbItalics, lbNewAttr, lbStrikeout))
-                Case FontStyle.Strikeout : .SelectionFont = New Font(.SelectionFont, CreateFontStyleFromAttributes(lbBold, lbItalics, lbUL, lbNewAttr))
+                Case FontStyle.Bold : SetFontRun(Rtb, i, New Font(.SelectionFont, CreateFontStyleFromAttributes(lbNewAttr, lbItalics, lbUL, lbStrikeout)))
+                Case FontStyle.Italic : SetFontRun(Rtb, i, New Font(.SelectionFont, CreateFontStyleFromAttributes(lbBold, lbNewAttr, lbUL, lbStrikeout)))
+                Case FontStyle.Underline : SetFontRun(Rtb, i, New Font(.SelectionFont, CreateFontStyleFromAttributes(lbBold, lbItalics, lbNewAttr, lbStrikeout)))
+                Case FontStyle.Strikeout : SetFontRun(Rtb, i, New Font(.SelectionFont, CreateFontStyleFromAttributes(lbBold, lbItalics, lbUL, lbNewAttr)))
                 Case Else
               End Select
             End If
           Next i
-          .SelectionStart = liStart
-          .SelectionLength = liLength
-          Rtb.SelectedRtf = FixEnDashAndOther_RE_Problems(goConverter.SelectedRtf)
+          SetFontRun(Rtb, i, Nothing)
           Rtb.SelectionStart = liBeforeSelectStart
           Rtb.SelectionLength = liBefSelLength
         Else
-          ' With nothing selected, only the font at the caret in the editor changes, and no round
-          ' trip through goConverter is made.
+          ' With nothing selected, only the font at the caret changes.
           With Rtb
             If Not .SelectionFont Is Nothing Then
               GetFontStyleAttributes(.SelectionFont, lbBold, lbItalics, lbUL, lbStrikeout)
