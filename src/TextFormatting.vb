@@ -544,7 +544,9 @@ Public Class TextFormatting
               .SelectionStart = liStart
               .SelectionLength = liLength
             End If
-          Else
+          ElseIf InStr(lsRtf, "\sub") > 0 Then
+            ' Only RTF that holds \sub is pasted back: Mono keeps no char offset and writes no \sub,
+            ' and pasting a selection's own RTF that ends at a line end joins that line with the next.
             .SelectedRtf = FixEnDashAndOther_RE_Problems(lsRtf.Replace("\sub", "").Replace("\nosupersub", ""))
             .SelectionStart = liStart
             .SelectionLength = liLength
