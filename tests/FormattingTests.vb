@@ -1,0 +1,125 @@
+''' <summary>
+''' The formatting commands of issue 12 on an article's contents, through the menu, shortcut and
+''' toolbar handlers that call them: the text stays as it was, the styles land on the chosen
+''' characters and come back from the RTF that is saved, and nothing throws.
+''' </summary>
+Public Class FormattingTests
+
+    Private Const Recipe As String = "{\rtf1\ansi{\fonttbl{\f0\fnil Arial;}}\f0\fs20 \b Bread\b0  needs flour.\par " & _
+        "Chill 2 hours.\par Add a dash of vinegar.\par }"
+    Private Const Text As String = "Bread needs flour." & vbLf & "Chill 2 hours." & vbLf & "Add a dash of vinegar." & vbLf
+
+    ''' <summary>
+    ''' Shows the recipe, as Mono itself saves contents, in the main form.
+    ''' </summary>
+    Private Function ShowRecipe() As frmMain
+        Dim FileName As String = Path.Combine(TempFolder(), "recipes.flr")
+        Dim DB As New FilerDatabase
+        Dim ErrStr As String = ""
+        Dim Limit As Boolean
+        Assert.True(DB.OpenDatabase(FileName, True, ErrStr), ErrStr)
+        Dim ID As Integer = DB.AddArticle(-1, "Bread", 0, Recipe, "", "", "", "", -1, Limit, ErrStr)
+        DB.CloseDatabase()
+        Dim Main As frmMain = OpenInMainForm(FileName)
+        Main.ShowItemGivenID(ID, True)
+        Return Main
+    End Function
+
+    Private Sub Choose(ByVal Main As frmMain, ByVal Part As String, Optional ByVal Length As Integer = -1)
+        Main.txtContents.Editor().SelectionStart = Text.IndexOf(Part)
+        Main.txtContents.Editor().SelectionLength = If(Length < 0, Part.Length, Length)
+    End Sub
+
+    Private Function StyleOf(ByVal Main As frmMain, ByVal Part As String) As Drawing.FontStyle
+        Choose(Main, Part)
+        Return Main.txtContents.Editor().SelectionFont.Style
+    End Function
+
+    ''' <summary>
+    ''' Loads the contents as saved, as moving to another article and back does. The caret goes
+    ''' first to the start, where Mono's SelectAll in GetText needs it (issue 12, item 4); Mono's
+    ''' own RTF adds an empty last line on each load, so trailing line breaks are not compared.
+    ''' </summary>
+    Private Sub Reload(ByVal Main As frmMain)
+        Main.txtContents.Editor().Select(0, 0)
+        Main.txtContents.SetContents(Main.txtContents.GetText(), Main.txtContents.ArticleID, "")
+        Assert.Equal(Text.TrimEnd(vbLf(0)), Main.txtContents.Editor().Text.TrimEnd(vbLf(0)))
+    End Sub
+
+    <Fact>
+    Public Sub BoldItalicUnderlineAndStrikeoutStyleTheSelectionOrTheCaret()
+        Dim Main As frmMain = ShowRecipe()
+        Try
+            Dim Box As ContentsBox = Main.txtContents.txtContents.txtContents
+            Choose(Main, "hours.")
+            CallMember(Box, "txtContents_KeyDown", Box.Editor(), New KeyEventArgs(Keys.Control Or Keys.U))
+            Choose(Main, "vinegar.")
+            CallMember(Main.txtContents, "tbContentsToolbar_ButtonClick", Main.txtContents.tbContentsToolbar.miStrikeOut, EventArgs.Empty)
+            Choose(Main, "Chill", 0)
+            CallMember(Box, "txtContents_KeyDown", Box.Editor(), New KeyEventArgs(Keys.Control Or Keys.B))
+            Assert.Equal(Drawing.FontStyle.Bold, Box.Editor().SelectionFont.Style)
+            Assert.Equal(Text, Box.Editor().Text)
+
+            Reload(Main)
+            Assert.Equal(Drawing.FontStyle.Underline, StyleOf(Main, "hours."))
+            Assert.Equal(Drawing.FontStyle.Strikeout, StyleOf(Main, "vinegar."))
+            Assert.Equal(Drawing.FontStyle.Regular, StyleOf(Main, "Chill 2 "))
+            Assert.Equal(Drawing.FontStyle.Regular, StyleOf(Main, "Add a dash of "))
+        Finally
+            CallMember(Main, "CloseFile")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SelectAllThenItalicKeepsTheOtherStylesInPlace()
+        Dim Main As frmMain = ShowRecipe()
+        Try
+            Main.txtContents.SelectAll()
+            CallMember(Main, "miItalic_Click", Main, EventArgs.Empty)
+            Reload(Main)
+            Assert.Equal(Drawing.FontStyle.Bold Or Drawing.FontStyle.Italic, StyleOf(Main, "Bread"))
+            For Each Part As String In {" needs flour.", "Chill 2 hours.", "Add a dash of vinegar."}
+                Assert.Equal(Drawing.FontStyle.Italic, StyleOf(Main, Part))
+            Next
+        Finally
+            CallMember(Main, "CloseFile")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SizeFromTheToolbarListThenAClickBelowTheText()
+        Dim Main As frmMain = ShowRecipe()
+        Try
+            Dim Editor As RichTextBox = Main.txtContents.Editor()
+            Choose(Main, "Chill 2 hours.")
+            Main.txtContents.tbContentsToolbar.miFontSize.Text = "14"
+            ' The click puts the caret on the empty last line.
+            Dim Click As New MouseEventArgs(MouseButtons.Left, 1, 200, Editor.Height - 10, 0)
+            CallMember(Editor, "OnMouseDown", Click)
+            CallMember(Editor, "OnMouseUp", Click)
+            Assert.True(Main.txtContents.Changed)
+
+            Reload(Main)
+            Choose(Main, "Chill 2 hours.")
+            Assert.Equal(14.0F, Editor.SelectionFont.Size)
+            Choose(Main, "Add a dash of vinegar.")
+            Assert.Equal(10.0F, Editor.SelectionFont.Size)
+        Finally
+            CallMember(Main, "CloseFile")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SubscriptAtALineEndKeepsTheLines()
+        Dim Main As frmMain = ShowRecipe()
+        Try
+            Choose(Main, "Chill 2 hours." & vbLf)
+            CallMember(Main, "miSubscript_Click", Main, EventArgs.Empty)
+            Assert.Equal(Text, Main.txtContents.Editor().Text)
+            Reload(Main)
+        Finally
+            CallMember(Main, "CloseFile")
+        End Try
+    End Sub
+
+End Class
