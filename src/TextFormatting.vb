@@ -132,7 +132,8 @@ Public Class TextFormatting
       Rtb.SelectionStart = liBefSelStart
       Rtb.SelectionLength = liBefSelLength
 
-      UpdateToolbarFont(FontName, Rtb.SelectionFont.Size, Toolbar)
+      ' A selection of mixed sizes has no SelectionFont; the toolbar then keeps its size.
+      If Not Rtb.SelectionFont Is Nothing Then UpdateToolbarFont(FontName, Rtb.SelectionFont.Size, Toolbar)
 
       ChangeSelectionFontName = True
     End If
