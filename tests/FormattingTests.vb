@@ -10,7 +10,7 @@ Public Class FormattingTests
     Private Const Text As String = "Bread needs flour." & vbLf & "Chill 2 hours." & vbLf & "Add a dash of vinegar." & vbLf
 
     ''' <summary>
-    ''' Shows the recipe, as Mono itself saves contents, in the main form.
+    ''' Shows the recipe, ending in a line break as the contents that Mono saves do.
     ''' </summary>
     Private Function ShowRecipe() As frmMain
         Dim FileName As String = Path.Combine(TempFolder(), "recipes.flr")
@@ -87,10 +87,11 @@ Public Class FormattingTests
     End Sub
 
     <Fact>
-    Public Sub SizeFromTheToolbarListThenAClickBelowTheText()
+    Public Sub SizeAndFontFromTheToolbarListsThenAClickBelowTheText()
         Dim Main As frmMain = ShowRecipe()
         Try
             Dim Editor As RichTextBox = Main.txtContents.Editor()
+            Dim Font As String = Main.txtContents.tbContentsToolbar.FontList.First(Function(Name) Name <> Editor.Font.Name)
             Choose(Main, "Chill 2 hours.")
             Main.txtContents.tbContentsToolbar.miFontSize.Text = "14"
             ' The click puts the caret on the empty last line.
@@ -98,12 +99,19 @@ Public Class FormattingTests
             CallMember(Editor, "OnMouseDown", Click)
             CallMember(Editor, "OnMouseUp", Click)
             Assert.True(Main.txtContents.Changed)
+            ' Then a font for two lines of two sizes and styles.
+            Choose(Main, "Bread needs flour." & vbLf & "Chill 2 hours.")
+            Main.txtContents.tbContentsToolbar.miFont.Text = Font
 
             Reload(Main)
             Choose(Main, "Chill 2 hours.")
             Assert.Equal(14.0F, Editor.SelectionFont.Size)
-            Choose(Main, "Add a dash of vinegar.")
+            Assert.Equal(Font, Editor.SelectionFont.Name)
+            Choose(Main, " needs flour.")
             Assert.Equal(10.0F, Editor.SelectionFont.Size)
+            Assert.Equal(Font, Editor.SelectionFont.Name)
+            Assert.Equal(Drawing.FontStyle.Bold, StyleOf(Main, "Bread"))
+            Assert.Equal(Font, Editor.SelectionFont.Name)
         Finally
             CallMember(Main, "CloseFile")
         End Try
