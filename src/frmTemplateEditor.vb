@@ -157,7 +157,7 @@ Public Class frmTemplateEditor
         ' The list is hidden while its rows are rebuilt and shown once all are added.
         p.Visible = False
         p.Clear()
-        ' Title must stay the first row; btnRename reads Fields.Item(0) as the Title editor.
+        ' Title must stay the first row; btnRename reads Text(0) as the Title's value.
         p.AddField("Title", FieldEditor.FieldTypes.PlainText, mTemplate.Fields.Item(fldindex).Title, FieldEditor.FieldCategories.Title)
         p.AddField("Show Title", FieldEditor.FieldTypes.Bool, mTemplate.Fields.Item(fldindex).ShowTitle, FieldEditor.FieldCategories.Title)
         p.AddField("Title Font", FieldEditor.FieldTypes.PlainText, mTemplate.Fields.Item(fldindex).TitleFont, FieldEditor.FieldCategories.Title)
@@ -301,7 +301,7 @@ Public Class frmTemplateEditor
                 'check that there is not already a field with this name
                 lst = lstFields
                 For i = 0 To lst.Count - 1
-                    If lst.Item(i).Name.ToLower = fldname.ToLower Then
+                    If FieldName(lst.Item(i).Text).ToLower = fldname.ToLower Then
                         MsgBox("That field already exists. Please choose a different name.")
                     End If
                 Next
@@ -414,9 +414,9 @@ Public Class frmTemplateEditor
                 fld.Refresh()
                 ' "<Edit Me>" is the placeholder LoadTemplate adds to an empty template. Its Title
                 ' row and the stored Title are set to the new name.
-                If CType(lstProperties.Fields(0), UserControl).Text = "<Edit Me>" Then
+                If lstProperties.Text(0) = "<Edit Me>" Then
                     'if it's a new field, update the Name and Title property values
-                    CType(lstProperties.Fields(0), UserControl).Text = NewFldName
+                    lstProperties.Text(0) = NewFldName
                     mTemplate.Fields.Item(lstFields.SelectedIndex).Title = NewFldName
                 End If
                 ' OriginalName keeps the name before this rename, and Renamed flags it. The
@@ -425,6 +425,8 @@ Public Class frmTemplateEditor
                 mTemplate.Fields.Item(lstFields.SelectedIndex).OriginalName = FldName
                 mTemplate.Fields.Item(lstFields.SelectedIndex).Name = NewFldName
                 mTemplate.Fields.Item(lstFields.SelectedIndex).Renamed = True
+                ' The shown properties now belong to the field under its new name.
+                mCurButtonName = fld.Text
             Else
                 MsgBox("A field with that name already exists.")
             End If
