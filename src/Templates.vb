@@ -498,7 +498,12 @@ Public Class Templates
             Txt &= "Notes=" & Notes & TemplatePropertyDelimiter
             Txt &= "Fields=" & Fields.ToStringWithNoDeletedFields() & TemplatePropertyDelimiter
             Txt &= "Location=" & Location & TemplatePropertyDelimiter
-            Txt &= "DefaultField=" & DefaultField
+            ' The default field's index moves up by one for each deleted field left out above it.
+            Dim NewDefaultField As Integer = DefaultField
+            For i As Integer = 0 To DefaultField - 1
+                If Fields.Item(i).Deleted Then NewDefaultField -= 1
+            Next
+            Txt &= "DefaultField=" & NewDefaultField
 
             Return Txt
         End Function
