@@ -530,7 +530,7 @@ Public Class frmTemplateManager
         Dim Found As Boolean
         Dim i As Integer
         Dim GlobalTemplate As Templates.Template
-        Dim j, k As Integer
+        Dim k As Integer
 
         Found = False
         Changed = False
@@ -547,23 +547,14 @@ Public Class frmTemplateManager
             End With
         Next
 
-        ' Any global template with the same name is deleted first. If that fails, the update stops
-        ' before anything is added.
-        For j = 0 To mTemplates.Count - 1
-            With mTemplates.Item(j)
-                If .Location = Templates.TemplateLocations.GlobalDB Then
-                    If .TemplateName = TemplateName Then
-                        frmMain.fDB.DeleteTemplate(TemplateName, Templates.TemplateLocations.GlobalDB, UndoID, strErr)
-                        If strErr = "" Then
-                            Exit For
-                        Else
-                            MsgBox("Could not update global template: " & strErr)
-                            Exit Sub
-                        End If
-                    End If
-                End If
-            End With
-        Next
+        ' Any global template with the same name is deleted first, from the global database itself:
+        ' the list hides a global template behind a local one of the same name. If that fails, the
+        ' update stops before anything is added.
+        frmMain.fDB.DeleteTemplate(TemplateName, Templates.TemplateLocations.GlobalDB, UndoID, strErr)
+        If strErr <> "" Then
+            MsgBox("Could not update global template: " & strErr)
+            Exit Sub
+        End If
 
         GlobalTemplate = New Templates.Template()
         ' The global copy is rebuilt from the local template's text, then marked global.
