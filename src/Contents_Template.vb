@@ -135,6 +135,9 @@ Public Class Contents_Template
          fNewNote = True
       End If
       mFed.SplitIntoFields(Text)
+      ' Empty contents come here converted into the template's fields, every one of them empty
+      ' (Contents.SetContents and frmMain.AttachTemplate convert them): a new note as well.
+      If mFed.JoinFields() = New FieldEncoderAndDecoder(Template, "").JoinFields() Then fNewNote = True
       ReDim mFields(mFed.Count - 1)
       'Starting at Top of pnlContainer, going down
       'Create a Label for each field, with text
@@ -203,6 +206,10 @@ Public Class Contents_Template
                End If
                .SelectionStart = 0
                .SelectionLength = 0
+               ' Under Mono the new font's RTF raises no TextChanged, which on Windows marks the
+               ' default value as an edit of the note, to be saved.
+               .Changed = True
+               ContentsTextChangedHandler(.txtContents, New ContentsBox.FilerTextboxEventArgs(ID, mFed.Item(i).FieldName))
             Else
                .SetText(CStr(mFed.Item(i).RTF), ID, mFed.Item(i).FieldName, boolPlainText)
             End If
