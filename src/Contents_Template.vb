@@ -206,10 +206,9 @@ Public Class Contents_Template
                End If
                .SelectionStart = 0
                .SelectionLength = 0
-               ' Under Mono the new font's RTF raises no TextChanged, which on Windows marks the
-               ' default value as an edit of the note, to be saved.
+               ' Under Mono the new font's RTF raises no TextChanged, so nothing marks the default
+               ' value changed and the note would be saved without it.
                .Changed = True
-               ContentsTextChangedHandler(.txtContents, New ContentsBox.FilerTextboxEventArgs(ID, mFed.Item(i).FieldName))
             Else
                .SetText(CStr(mFed.Item(i).RTF), ID, mFed.Item(i).FieldName, boolPlainText)
             End If
