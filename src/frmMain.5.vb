@@ -531,6 +531,11 @@ Partial Public Class frmMain
         tbReplace.Enabled = False
         tbMoveTo.Enabled = False
         tbCopyTo.Enabled = False
+        tbUndo.Enabled = False
+        tbRedo.Enabled = False
+        ' Mono runs the shortcut of an item under the disabled Edit menu.
+        miUndo.Enabled = False
+        miRedo.Enabled = False
 
         miInsertObjectLink.Enabled = False
 

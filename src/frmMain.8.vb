@@ -22,6 +22,8 @@ Partial Public Class frmMain
         End If
         timBackupTimer.Enabled = False
         ClearAll()
+        ' Mono keeps the emptied box's undo, and undoing it there ends the program.
+        txtContents.txtContents.txtContents.txtContents.ClearUndo()
         ' No article is shown now, so a file opened next loads its first article even where the IDs match.
         txtContents.ArticleID = 0
         HideListboxes()

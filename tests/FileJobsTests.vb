@@ -151,10 +151,15 @@ Public Class FileJobsTests
         Dim First As Integer = Main.txtContents.ArticleID
         Preferences.iBackupAfterClose = True
         Main.txtContents.SetContents(RTF_Subs.MakeRTF("typed notes"), First, "")
+        Main.txtContents.txtContents.txtContents.txtContents.SelectedText = " more"
         Main.mContentsChanged = True
+        Assert.True(Main.txtContents.CanUndo())
 
         CallMember(Main, "CloseFile")
         Assert.False(Main.fDB.IsOpen)
+        ' Nothing is left to undo or redo: Mono's undo of the emptied box would end the program.
+        Assert.False(Main.txtContents.CanUndo())
+        Assert.False(Main.tbUndo.Enabled OrElse Main.tbRedo.Enabled OrElse Main.miUndo.Enabled OrElse Main.miRedo.Enabled)
         Assert.False(Preferences.FileIsOpen(FileName))
         Assert.Empty(Labels(Main.lstCabinet))
         Assert.False(Main.lstCabinet.Visible)
