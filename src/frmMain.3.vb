@@ -196,7 +196,7 @@ Partial Public Class frmMain
 
     Private Sub Redo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbRedo.Click, miRedo.Click
         SaveContents()
-        If gFocusItem = FocusItem.Contents Then
+        If gFocusItem = FocusItem.Contents AndAlso txtContents.CanRedo Then
             txtContents.Redo()
             UpdateUndoMenuItem(fDB.Undo)
             UpdateRedoMenuItem(fDB.Undo)

@@ -20,6 +20,22 @@ Public Class ArticleJobsTests
     End Sub
 
     <Fact>
+    Public Sub RedoWithTheFocusInTheContentsRedoesTheUndoneStep()
+        Dim Work, Projects As Integer
+        Dim Main As frmMain = OpenInMainForm(NewSampleFile(Work, Projects))
+        Try
+            Dim ID As Integer = CInt(CallMember(Main, "AddNewArticle", Main.lstCabinet, "Archive"))
+            Main.fDB.Undo.Undo()
+            Assert.False(Main.fDB.ArticleExists(ID))
+            gFocusItem = FocusItem.Contents
+            CallMember(Main, "Redo_Click", Main, EventArgs.Empty)
+            Assert.True(Main.fDB.ArticleExists(ID))
+        Finally
+            CallMember(Main, "CloseFile")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub RenameChangesTheListAndTheFile()
         Dim Work, Projects As Integer
         Dim Main As frmMain = OpenInMainForm(NewSampleFile(Work, Projects))
