@@ -675,9 +675,9 @@ Partial Public Class frmMain
                 ' An error while listing files is swallowed. The list is then short or empty, and
                 ' fewer or no files are removed.
                 Try
-                    ' Any top-level file whose name starts with FileName and ends with the
-                    ' extension counts toward the total and may be deleted.
-                    For Each FoundFile In My.Computer.FileSystem.GetFiles(Folder, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, FileName & "*" & ExtensionWithPeriod)
+                    ' Only the names that Backup writes (FileName, its time stamp, the extension)
+                    ' count toward the total and may be deleted, not those of another file.
+                    For Each FoundFile In My.Computer.FileSystem.GetFiles(Folder, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, FileName & " (????????-??????)" & ExtensionWithPeriod)
                         'Sort the files by creation time
 
                         NumFiles += 1

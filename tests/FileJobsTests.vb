@@ -15,7 +15,7 @@ Public Class FileJobsTests
 
     Private Function Backup(ByVal Main As frmMain) As String
         CallForTrue(Main, "Backup", Main.fDB.FileInfo.BackupFolder & "\" & Main.fDB.FileInfo.NameOnly, ".flr_backup", False, True, "")
-        Return Directory.GetFiles(Main.fDB.FileInfo.BackupFolder.Replace("\", "/"), "*.flr_backup").OrderBy(Function(F) F).Last()
+        Return Directory.GetFiles(Main.fDB.FileInfo.BackupFolder.Replace("\", "/"), Main.fDB.FileInfo.NameOnly & " (*).flr_backup").OrderBy(Function(F) F).Last()
     End Function
 
     Private Function Titles(ByVal Main As frmMain, ByVal ParentID As Integer) As String()
@@ -32,14 +32,17 @@ Public Class FileJobsTests
         Dim Main As frmMain = OpenInMainForm(NewSampleFile(Work, Projects))
         Dim ErrStr As String = ""
         Try
-            ' Two older backups of this file; with two to keep, the oldest goes.
+            ' Two older backups of this file; with two to keep, the oldest goes. The older backup
+            ' of sampleR.flr beside them is not this file's and stays.
             Dim Folder As String = Main.fDB.FileInfo.BackupFolder.Replace("\", "/")
             Directory.CreateDirectory(Folder)
+            File.WriteAllText(Folder & "/sampleR (19990101-000000).flr_backup", "")
+            File.SetLastWriteTime(Folder & "/sampleR (19990101-000000).flr_backup", #1/1/1999#)
             File.WriteAllText(Folder & "/sample (20000101-000000).flr_backup", "")
             File.WriteAllText(Folder & "/sample (20000102-000000).flr_backup", "")
             Preferences.iMaxBackups = 2
             Dim BackupFile As String = Backup(Main)
-            Assert.Equal({"sample (20000102-000000).flr_backup", Path.GetFileName(BackupFile)}, _
+            Assert.Equal({"sample (20000102-000000).flr_backup", Path.GetFileName(BackupFile), "sampleR (19990101-000000).flr_backup"}, _
                          Directory.GetFiles(Folder).Select(Function(F) Path.GetFileName(F)).OrderBy(Function(F) F).ToArray())
 
             Main.fDB.DeleteArticle(Work, Main.fDB.Undo.GetUndoID("Delete"), True, ErrStr)
