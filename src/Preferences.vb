@@ -205,8 +205,19 @@ Module Preferences
 
                     ' The count includes this process, so a length of 1 or less means no other
                     ' copy is running. The vshost name covers running under the Visual Studio
-                    ' hosting process.
-                    Dim processes() As System.Diagnostics.Process = System.Diagnostics.Process.GetProcessesByName("NoteFiler")
+                    ' hosting process. Under Mono only this process bears the program's name;
+                    ' another copy is named after the runtime (mono-sgen), so a copy is known by
+                    ' the program's own module among its modules.
+                    Dim Program As String = System.Reflection.Assembly.GetExecutingAssembly().ManifestModule.Name
+                    Dim processes() As System.Diagnostics.Process = Array.FindAll(System.Diagnostics.Process.GetProcesses(), _
+                        Function(P As System.Diagnostics.Process)
+                            Try
+                                Return P.Modules.Cast(Of System.Diagnostics.ProcessModule).Any(Function(M) M.ModuleName = Program)
+                            Catch ex As InvalidOperationException
+                                ' The process ended after the list was taken.
+                                Return False
+                            End Try
+                        End Function)
                     If processes.Length = 0 Then
                         processes = System.Diagnostics.Process.GetProcessesByName("NoteFiler.vshost")
                     End If

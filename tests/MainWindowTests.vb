@@ -38,6 +38,27 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub AStartLeavesTheFilesOpenInAnotherRunningCopyOpen()
+        Dim Work, Projects As Integer
+        Dim FileName As String = NewSampleFile(Work, Projects)
+        ' Another copy of the program started on the file; it shares the preferences folder.
+        Dim Other As New ProcessStartInfo("mono", """" & GetType(frmMain).Assembly.Location & """ """ & FileName & """") With {.UseShellExecute = False}
+        Using Copy As Process = Process.Start(Other)
+            Try
+                For i As Integer = 1 To 200
+                    If Preferences.FileIsOpen(FileName) Then Exit For
+                    Threading.Thread.Sleep(100)
+                Next
+                Assert.True(Preferences.FileIsOpen(FileName))
+                Preferences.LoadPreferences()
+                Assert.True(Preferences.FileIsOpen(FileName))
+            Finally
+                Copy.Kill()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ListsStandTwoByTwoBesideTheContentsOrInARowOnTop()
         Dim Work, Projects As Integer
         Dim Main As frmMain = OpenInMainForm(NewSampleFile(Work, Projects))
