@@ -820,6 +820,9 @@ Partial Public Class frmMain
         ' Set the tooltips' properties...
         With lblToolTip
             .Visible = False
+            ' Mono sizes a bordered AutoSize label too low to draw its line unless it measures
+            ' as GDI+ draws.
+            .UseCompatibleTextRendering = True
             .Text = TipText
             .Left = X + List.Left + List.ListControl.Left + 12
             TopMargin = tbMainMenu.Height + SplitPane.Top + List.Top + SplitPane.Margin.Top
