@@ -287,6 +287,20 @@ Partial Public Class frmMain
         NewArticle(e.ListLevel)
     End Sub
 
+    Private Sub FilerBox_DeleteID(ByVal sender As Object, ByVal e As FilerListBox.FilerListboxEventArgs) Handles lstCabinet.DeleteID, _
+                                        lstDrawer.DeleteID, lstFolder.DeleteID, lstItem.DeleteID
+        SaveContents()
+        DeleteID(fDB.Undo.GetUndoID("Delete"), e.ArticleID)
+    End Sub
+
+    ''' <summary>
+    ''' The top of the list of that level, as RepositionListboxes places it.
+    ''' </summary>
+    Private Sub FilerBox_QueryTop(ByVal ListType As FilerListBox.FilerListLevel, ByRef TopY As Integer) Handles lstCabinet.QueryTop, _
+                                        lstDrawer.QueryTop, lstFolder.QueryTop, lstItem.QueryTop
+        TopY = gFilerListbox(ListType).Top
+    End Sub
+
 #End Region
 
 #Region " Menus "
