@@ -258,7 +258,7 @@ Module Import
                 End If
             End While
             fDB.EndTransaction()
-            frmMain.SetStatusText("Import Complete.")
+            MsgBox("Import Complete.")
 
             RetVal = True
             mFile.Close()

@@ -75,9 +75,14 @@ Public Class FileJobsTests
 
             CallMember(Main, "CloseFile")
             OpenInMainForm(Folder & "/new.flr")
+            ' The 3.0 import ends in its "Import Complete." message box, which this timer closes.
+            Dim Closer As New System.Windows.Forms.Timer With {.Interval = 100}
+            AddHandler Closer.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(F) F.Modal).ToList().ForEach(Sub(F) F.Close())
+            Closer.Start()
             For Each Name As String In {"sample.flr_export", "old.txt", "list.txt"}
                 Assert.True(Filer_2012.Import.ImportFile(Folder & "/" & Name, Main.fDB, Main.fDB.Undo.GetUndoID("Import"), False, False, True))
             Next
+            Closer.Dispose()
 
             Assert.Equal({"Apples", gDefaultCabinetText, gDefaultCabinetText, "Garden", "Home", "Pears", "Work"}, Titles(Main, 0))
             Dim NewWork As Integer = IDOf(Main, 0, "Work")
