@@ -47,6 +47,8 @@ Public Class MainWindowTests
             Try
                 For i As Integer = 1 To 200
                     If Preferences.FileIsOpen(FileName) Then Exit For
+                    ' The copy asks for the clipboard, which an earlier test may have left this process owning.
+                    Application.DoEvents()
                     Threading.Thread.Sleep(100)
                 Next
                 Assert.True(Preferences.FileIsOpen(FileName))
