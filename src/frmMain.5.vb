@@ -531,6 +531,11 @@ Partial Public Class frmMain
         tbReplace.Enabled = False
         tbMoveTo.Enabled = False
         tbCopyTo.Enabled = False
+        tbUndo.Enabled = False
+        tbRedo.Enabled = False
+        ' Mono runs the shortcut of an item under the disabled Edit menu.
+        miUndo.Enabled = False
+        miRedo.Enabled = False
 
         miInsertObjectLink.Enabled = False
 
@@ -815,6 +820,9 @@ Partial Public Class frmMain
         ' Set the tooltips' properties...
         With lblToolTip
             .Visible = False
+            ' Mono sizes a bordered AutoSize label too low to draw its line unless it measures
+            ' as GDI+ draws.
+            .UseCompatibleTextRendering = True
             .Text = TipText
             .Left = X + List.Left + List.ListControl.Left + 12
             TopMargin = tbMainMenu.Height + SplitPane.Top + List.Top + SplitPane.Margin.Top

@@ -15,7 +15,7 @@ Public Class FileJobsTests
 
     Private Function Backup(ByVal Main As frmMain) As String
         CallForTrue(Main, "Backup", Main.fDB.FileInfo.BackupFolder & "\" & Main.fDB.FileInfo.NameOnly, ".flr_backup", False, True, "")
-        Return Directory.GetFiles(Main.fDB.FileInfo.BackupFolder.Replace("\", "/"), "*.flr_backup").OrderBy(Function(F) F).Last()
+        Return Directory.GetFiles(Main.fDB.FileInfo.BackupFolder.Replace("\", "/"), Main.fDB.FileInfo.NameOnly & " (*).flr_backup").OrderBy(Function(F) F).Last()
     End Function
 
     Private Function Titles(ByVal Main As frmMain, ByVal ParentID As Integer) As String()
@@ -32,14 +32,17 @@ Public Class FileJobsTests
         Dim Main As frmMain = OpenInMainForm(NewSampleFile(Work, Projects))
         Dim ErrStr As String = ""
         Try
-            ' Two older backups of this file; with two to keep, the oldest goes.
+            ' Two older backups of this file; with two to keep, the oldest goes. The older backup
+            ' of sampleR.flr beside them is not this file's and stays.
             Dim Folder As String = Main.fDB.FileInfo.BackupFolder.Replace("\", "/")
             Directory.CreateDirectory(Folder)
+            File.WriteAllText(Folder & "/sampleR (19990101-000000).flr_backup", "")
+            File.SetLastWriteTime(Folder & "/sampleR (19990101-000000).flr_backup", #1/1/1999#)
             File.WriteAllText(Folder & "/sample (20000101-000000).flr_backup", "")
             File.WriteAllText(Folder & "/sample (20000102-000000).flr_backup", "")
             Preferences.iMaxBackups = 2
             Dim BackupFile As String = Backup(Main)
-            Assert.Equal({"sample (20000102-000000).flr_backup", Path.GetFileName(BackupFile)}, _
+            Assert.Equal({"sample (20000102-000000).flr_backup", Path.GetFileName(BackupFile), "sampleR (19990101-000000).flr_backup"}, _
                          Directory.GetFiles(Folder).Select(Function(F) Path.GetFileName(F)).OrderBy(Function(F) F).ToArray())
 
             Main.fDB.DeleteArticle(Work, Main.fDB.Undo.GetUndoID("Delete"), True, ErrStr)
@@ -72,9 +75,14 @@ Public Class FileJobsTests
 
             CallMember(Main, "CloseFile")
             OpenInMainForm(Folder & "/new.flr")
+            ' The 3.0 import ends in its "Import Complete." message box, which this timer closes.
+            Dim Closer As New System.Windows.Forms.Timer With {.Interval = 100}
+            AddHandler Closer.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(F) F.Modal).ToList().ForEach(Sub(F) F.Close())
+            Closer.Start()
             For Each Name As String In {"sample.flr_export", "old.txt", "list.txt"}
                 Assert.True(Filer_2012.Import.ImportFile(Folder & "/" & Name, Main.fDB, Main.fDB.Undo.GetUndoID("Import"), False, False, True))
             Next
+            Closer.Dispose()
 
             Assert.Equal({"Apples", gDefaultCabinetText, gDefaultCabinetText, "Garden", "Home", "Pears", "Work"}, Titles(Main, 0))
             Dim NewWork As Integer = IDOf(Main, 0, "Work")
@@ -151,10 +159,15 @@ Public Class FileJobsTests
         Dim First As Integer = Main.txtContents.ArticleID
         Preferences.iBackupAfterClose = True
         Main.txtContents.SetContents(RTF_Subs.MakeRTF("typed notes"), First, "")
+        Main.txtContents.txtContents.txtContents.txtContents.SelectedText = " more"
         Main.mContentsChanged = True
+        Assert.True(Main.txtContents.CanUndo())
 
         CallMember(Main, "CloseFile")
         Assert.False(Main.fDB.IsOpen)
+        ' Nothing is left to undo or redo: Mono's undo of the emptied box would end the program.
+        Assert.False(Main.txtContents.CanUndo())
+        Assert.False(Main.tbUndo.Enabled OrElse Main.tbRedo.Enabled OrElse Main.miUndo.Enabled OrElse Main.miRedo.Enabled)
         Assert.False(Preferences.FileIsOpen(FileName))
         Assert.Empty(Labels(Main.lstCabinet))
         Assert.False(Main.lstCabinet.Visible)
