@@ -206,9 +206,9 @@ Public Class Contents_Template
                End If
                .SelectionStart = 0
                .SelectionLength = 0
-               ' Under Mono the new font's RTF raises no TextChanged, so nothing marks the default
-               ' value changed and the note would be saved without it.
-               .Changed = True
+               ' The default, in its font, is the field's text when the note is saved: under Mono
+               ' the new font raises no TextChanged, so the field is not marked changed.
+               mFed.Item(i).RTF = .GetText
             Else
                .SetText(CStr(mFed.Item(i).RTF), ID, mFed.Item(i).FieldName, boolPlainText)
             End If
