@@ -71,7 +71,7 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Adds the articles of an export (4.0 or 3.0), a tab-separated text or a Filer 2.1 database to
-    ''' the open file as one undo step, then shows them.
+    ''' the open file as one undo step, then shows them. The importers tell that they are done.
     ''' </summary>
     Private Sub Import()
         With dlgOpen
@@ -84,7 +84,6 @@ Partial Public Class frmMain
                 Preferences.iLastVisitedImportFolder = FolderGivenFullPath(.FileName)
                 If Filer_2012.Import.ImportFile(.FileName, fDB, fDB.Undo.GetUndoID("Import"), False, False, True) Then
                     ShowFirstCabinet()
-                    MsgBox("Import Complete.")
                 End If
             End If
         End With
