@@ -803,7 +803,7 @@ Public Class Contents
                     oNewEditor = mBigEditor.txtContents.txtContents.txtContents.txtContents
                     oContentsBox = DirectCast(sender, System.Windows.Forms.RichTextBox)
                     oNewEditor.Clear()
-                    oNewEditor.Rtf = RTF_Subs.FixEnDashAndOther_RE_Problems(oContentsBox.Rtf)
+                    oNewEditor.Rtf = RTF_Subs.FixEnDashAndOther_RE_Problems(RTF_Subs.WithoutFinalPar(oContentsBox.Rtf))
                     oNewEditor.Enabled = True ' make sure it is enabled - this fixes a problem in TX - textbox is automatically disabled when assigning an rtf for some reason
                     ' While the dialog is open, the global editor points at the big editor, so
                     ' toolbar and format commands act on it. It is pointed back at the original
@@ -814,7 +814,7 @@ Public Class Contents
                     ' original RTF is left untouched.
                     If (mBigEditor.Text_Changed = True) Then
                         oContentsBox.Clear()
-                        oContentsBox.Rtf = RTF_Subs.FixEnDashAndOther_RE_Problems(oNewEditor.Rtf)
+                        oContentsBox.Rtf = RTF_Subs.FixEnDashAndOther_RE_Problems(RTF_Subs.WithoutFinalPar(oNewEditor.Rtf))
                     End If
                     GlobalVars.goCurStyledTextEditor = oContentsBox
                     mBigEditor.Close()

@@ -380,7 +380,7 @@ Public Class ContentsBox
             ' RTF going into a plain-text box goes through goConverter. Every font, size and style
             ' in it is replaced by TextFont before insertion.
             If RTF_Subs.IsRTF(Text) Then
-                goConverter.Rtf = Text
+                goConverter.Rtf = RTF_Subs.WithoutFinalPar(Text)
                 ' Under Mono the first SelectAll after Rtf is set selects nothing unless the caret
                 ' has been placed.
                 goConverter.SelectionStart = 0
@@ -388,14 +388,14 @@ Public Class ContentsBox
                 'Protect from exceptions if TextFont is Nothing
                 If Not (TextFont Is Nothing) Then goConverter.SelectionFont = TextFont
                 ' The box was just cleared, so the whole text is set, as below.
-                txtContents.Rtf = RTF_Subs.FixEnDashAndOther_RE_Problems(goConverter.SelectedRtf)
+                txtContents.Rtf = RTF_Subs.FixEnDashAndOther_RE_Problems(RTF_Subs.WithoutFinalPar(goConverter.SelectedRtf))
             Else
                 txtContents.SelectedText = Text
             End If
         Else
             If RTF_Subs.IsRTF(Text) Then
                 ' The box was just cleared, so the whole text is set: Mono fails to insert RTF without text ({\rtf1 }) at the selection.
-                txtContents.Rtf = RTF_Subs.FixEnDashAndOther_RE_Problems(RTF_Subs.MakeRTF(Text))
+                txtContents.Rtf = RTF_Subs.FixEnDashAndOther_RE_Problems(RTF_Subs.WithoutFinalPar(RTF_Subs.MakeRTF(Text)))
             Else
                 txtContents.SelectedText = Text
             End If

@@ -346,6 +346,15 @@ Module RTF_Subs
     End Function
 
 
+    ''' <summary>
+    ''' Mono's RichTextBox reads the \par that ends the last paragraph as one more, empty line, and
+    ''' writes that \par again, so each load of a document it wrote would add a line. A whole
+    ''' document loses its final \par before it is loaded.
+    ''' </summary>
+    Public Function WithoutFinalPar(ByVal RTF As String) As String
+        Return System.Text.RegularExpressions.Regex.Replace(RTF, "\\par\s*\}\s*$", "}")
+    End Function
+
     Public Function MakeRTF(ByVal FullRTF As String) As String
         ' The text is wrapped as is; backslashes and braces in it are read as RTF markup.
         If Not IsRTF(FullRTF) Then FullRTF = "{\rtf1 " & FullRTF & "}"

@@ -6,11 +6,11 @@
 Public Class FormattingTests
 
     Private Const Recipe As String = "{\rtf1\ansi{\fonttbl{\f0\fnil Arial;}}\f0\fs20 \b Bread\b0  needs flour.\par " & _
-        "Chill 2 hours.\par Add a dash of vinegar.\par }"
+        "Chill 2 hours.\par Add a dash of vinegar.\par\par }"
     Private Const Text As String = "Bread needs flour." & vbLf & "Chill 2 hours." & vbLf & "Add a dash of vinegar." & vbLf
 
     ''' <summary>
-    ''' Shows the recipe, ending in a line break as the contents that Mono saves do.
+    ''' Shows the recipe, ending in an empty line.
     ''' </summary>
     Private Function ShowRecipe() As frmMain
         Dim FileName As String = Path.Combine(TempFolder(), "recipes.flr")
@@ -37,13 +37,13 @@ Public Class FormattingTests
 
     ''' <summary>
     ''' Loads the contents as saved, as moving to another article and back does. The caret goes
-    ''' first to the start, where Mono's SelectAll in GetText needs it (issue 12, item 4); Mono's
-    ''' own RTF adds an empty last line on each load, so trailing line breaks are not compared.
+    ''' first to the start, where Mono's SelectAll in GetText needs it (issue 12, item 4). The text
+    ''' comes back as it was, with no empty line added by the final \par of Mono's RTF.
     ''' </summary>
     Private Sub Reload(ByVal Main As frmMain)
         Main.txtContents.Editor().Select(0, 0)
         Main.txtContents.SetContents(Main.txtContents.GetText(), Main.txtContents.ArticleID, "")
-        Assert.Equal(Text.TrimEnd(vbLf(0)), Main.txtContents.Editor().Text.TrimEnd(vbLf(0)))
+        Assert.Equal(Text, Main.txtContents.Editor().Text)
     End Sub
 
     <Fact>
