@@ -206,9 +206,6 @@ Public Class Contents_Template
                End If
                .SelectionStart = 0
                .SelectionLength = 0
-               ' The default, in its font, is the field's text when the note is saved: under Mono
-               ' the new font raises no TextChanged, so the field is not marked changed.
-               mFed.Item(i).RTF = .GetText
             Else
                .SetText(CStr(mFed.Item(i).RTF), ID, mFed.Item(i).FieldName, boolPlainText)
             End If
@@ -286,17 +283,15 @@ Public Class Contents_Template
    End Sub
 
    ''' <summary>
-   ''' Only editors marked Changed are copied back into mFed. Unchanged fields are joined from the
-   ''' RTF they were decoded from. Returns "" when no fields are loaded.
+   ''' Every editor is copied back into mFed: under Mono a change of format raises no TextChanged,
+   ''' so an editor's Changed flag misses it. Returns "" when no fields are loaded.
    ''' </summary>
    Public Function GetText() As String
       'Save individual sections
       If Not IsNothing(mFields) Then
          Dim i As Integer
          For i = 0 To mFields.GetUpperBound(0)
-            If mFields(i).Editor.Changed Then
-               mFed.Item(i).RTF = mFields(i).Editor.GetText
-            End If
+            mFed.Item(i).RTF = mFields(i).Editor.GetText
          Next
          Return mFed.JoinFields()
       Else

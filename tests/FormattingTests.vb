@@ -130,4 +130,31 @@ Public Class FormattingTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub BoldInATemplateFieldIsSaved()
+        Dim Work, Projects As Integer
+        Dim Main As frmMain = OpenInMainForm(NewSampleFile(Work, Projects))
+        Try
+            Dim ErrStr As String = ""
+            Dim Meeting As New Templates.Template
+            Meeting.TemplateName = "Meeting"
+            Meeting.Fields.Add("Date")
+            Meeting.Fields.Add("Notes")
+            Meeting.DefaultField = 1
+            Assert.True(Main.fDB.AddTemplate(Meeting, Templates.TemplateLocations.LocalDB, -1, ErrStr), ErrStr)
+            Assert.True(Main.AttachTemplate(Work, "Meeting", -1, ErrStr), ErrStr)
+            Main.ShowItemGivenID(Work, True)
+            ' The toolbar's Bold on "work" in the Notes field, then another article.
+            GlobalVars.goCurStyledTextEditor.Select(0, 4)
+            CallMember(Main.txtContents, "tbContentsToolbar_ButtonClick", Main.txtContents.tbContentsToolbar.miBold, EventArgs.Empty)
+            Main.ShowItemGivenID(Projects, True)
+
+            Dim Fields As New FieldEncoderAndDecoder
+            Fields.SplitIntoFields(Main.fDB.GetContents(Work, ""))
+            Assert.Contains("\b", Fields(1).RTF)
+        Finally
+            CallMember(Main, "CloseFile")
+        End Try
+    End Sub
+
 End Class
