@@ -580,7 +580,7 @@ Public Class ContentsBox
                     Dim mRTF As String = .Rtf
                     .Font = Value
                     .SelectionFont = Value
-                    .Rtf = FixEnDashAndOther_RE_Problems(mRTF)
+                    .Rtf = FixEnDashAndOther_RE_Problems(WithoutFinalPar(mRTF))
                     .SelectionStart = tmpSelectionStart
                     .SelectionLength = tmpSelectionLength
                 End With
