@@ -35,9 +35,9 @@ Public Class frmHelp
 
 #Region "PROCEDURES"
     ''' <summary>
-    ''' Adds up the wrapped height of each CRLF-separated line at the pane's inner width, plus one
-    ''' spare line. With 16-pixel lines, three lines give 64. With zero padding, a 352-high form
-    ''' over a 329-high pane becomes 23 + 64 = 87.
+    ''' Adds up the wrapped height of each CRLF-separated line at the inner width of the pane's
+    ''' label, plus one spare line. With 16-pixel lines, three lines give 64. With zero padding, a
+    ''' 352-high form over a 329-high pane becomes 23 + 64 = 87.
     ''' </summary>
     Private Sub DetermineLinesOfText()
         Dim strHelp As String = Me.HelpText
@@ -48,17 +48,21 @@ Public Class frmHelp
 
         ' Empty text leaves the size unchanged.
         If strHelp.Length > 0 Then
+            ' Mono scales the form when it is built but leaves the pane (AutoScaleMode.None) at its
+            ' designed size, so the pane is fitted below the strip again before it is measured. The
+            ' text wraps inside the pane's label, within its inset and padding, so lines are measured there.
+            Me.infHelp.Size = New Size(Me.ClientSize.Width, Me.ClientSize.Height - Me.infHelp.Top)
             g.PageUnit = GraphicsUnit.Pixel
             strSplit = Split(strHelp, vbCrLf)
             For lngIndex = 0 To strSplit.GetUpperBound(0)
                 ' Blank lines are measured as "a" so they still take one line of height.
                 If strSplit(lngIndex) = "" Then
-                    lngHeight += CType(g.MeasureString("a", Me.infHelp.Font, Me.infHelp.DisplayRectangle.Width - (Me.infHelp.Padding.Left + Me.infHelp.Padding.Right), New StringFormat).Height, Integer)
+                    lngHeight += CType(g.MeasureString("a", Me.infHelp.Font, Me.infHelp.lblLabel.DisplayRectangle.Width - (Me.infHelp.lblLabel.Padding.Left + Me.infHelp.lblLabel.Padding.Right), New StringFormat).Height, Integer)
                 Else
-                    lngHeight += CType(g.MeasureString(strSplit(lngIndex), Me.infHelp.Font, Me.infHelp.DisplayRectangle.Width - (Me.infHelp.Padding.Left + Me.infHelp.Padding.Right), New StringFormat).Height, Integer)
+                    lngHeight += CType(g.MeasureString(strSplit(lngIndex), Me.infHelp.Font, Me.infHelp.lblLabel.DisplayRectangle.Width - (Me.infHelp.lblLabel.Padding.Left + Me.infHelp.lblLabel.Padding.Right), New StringFormat).Height, Integer)
                 End If
             Next lngIndex
-            lngHeight += CType(g.MeasureString("a", Me.infHelp.Font, Me.infHelp.DisplayRectangle.Width - (Me.infHelp.Padding.Left + Me.infHelp.Padding.Right), New StringFormat).Height, Integer)
+            lngHeight += CType(g.MeasureString("a", Me.infHelp.Font, Me.infHelp.lblLabel.DisplayRectangle.Width - (Me.infHelp.lblLabel.Padding.Left + Me.infHelp.lblLabel.Padding.Right), New StringFormat).Height, Integer)
             lngIndex = Me.Height - Me.infHelp.Height
             Me.Height = lngIndex + lngHeight + Me.infHelp.Padding.Top + Me.infHelp.Padding.Bottom
         End If
