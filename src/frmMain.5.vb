@@ -150,7 +150,7 @@ Partial Public Class frmMain
                         ' reports success.
                         List = ListboxSubs.ListBoxGivenFilerListType(FilerListBox.FilerListLevel.ltCabinet)
                         If List.Items.Count > 0 Then
-                            ShowItemGivenID(DirectCast(List.Items.Item(0), FilerListBox.FilerListItem).ID)
+                            ShowItemGivenID(DirectCast(List.Items.Item(0), FilerListBox.FilerListItem).ID, True)
                         End If
                         MsgBox("Restore was successful.")
                     End If
@@ -826,7 +826,9 @@ Partial Public Class frmMain
             .Text = TipText
             .Left = X + List.Left + List.ListControl.Left + 12
             TopMargin = tbMainMenu.Height + SplitPane.Top + List.Top + SplitPane.Margin.Top
-            .Top = (Y + TopMargin + List.ListControl.Top) - (List.lstList.GetItemRectangle(ItemIndex).Height + 6)
+            ' Under Mono the label stands taller than a row; its own height keeps it off the pointer,
+            ' where it would take the mouse from the list, whose MouseLeave hides it.
+            .Top = (Y + TopMargin + List.ListControl.Top) - (Math.Max(List.lstList.GetItemRectangle(ItemIndex).Height, .Height) + 6)
             .Visible = True
         End With
 
