@@ -100,6 +100,7 @@ Public Class Contents
     Public Sub Redo()
         If (mContentsType = ContentsTypes.Normal) Then
             txtContents.txtContents.txtContents.Redo()
+            txtContents.txtContents.txtContents.Invalidate() ' Mono's Redo does not repaint the box
         Else
             txtTemplate.Redo()
         End If

@@ -492,6 +492,7 @@ Public Class Contents_Template
    End Sub
    Public Sub Redo()
       CType(mFields(mCurrentEditorIndex).Editor.txtContents, TextBoxWithFormatting).Redo()
+      mFields(mCurrentEditorIndex).Editor.txtContents.Invalidate() ' Mono's Redo does not repaint the box
    End Sub
    Public Property SelectionFont() As Font
       Get

@@ -1072,7 +1072,7 @@ Public Class Undo
         ' While the contents text box has focus and its own undo buffer is not empty, the label
         ' names that text-box edit instead of the next database group.
         If gFocusItem = GlobalVars.FocusItem.Contents _
-            AndAlso frmMain.txtContents.CanUndo Then
+            AndAlso frmMain.txtContents.CanRedo Then
             RedoDescr = "Redo edit text"
         ElseIf Not RedoID = -1 Then
             ' The redo label comes from the group's first row, and the undo label from its last

@@ -296,6 +296,9 @@ Partial Public Class frmMain
         Else
             UpdateUndoMenuItem(fDB.Undo)
         End If
+        ' Mono's text box takes Ctrl+Z itself, before the menu's shortcut, so Undo_Click does not
+        ' set the redo label that an undone edit gives.
+        UpdateRedoMenuItem(fDB.Undo)
     End Sub
 
     Private Sub txtContents_ContentsGotFocus(ByVal sender As Object, ByVal e As ContentsBox.FilerTextboxEventArgs) Handles txtContents.ContentsGotFocus

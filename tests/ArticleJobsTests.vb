@@ -20,7 +20,7 @@ Public Class ArticleJobsTests
     End Sub
 
     <Fact>
-    Public Sub RedoWithTheFocusInTheContentsRedoesTheUndoneStep()
+    Public Sub RedoWithTheFocusInTheContentsRedoesTheUndoneTypingElseTheUndoneStep()
         Dim Work, Projects As Integer
         Dim Main As frmMain = OpenInMainForm(NewSampleFile(Work, Projects))
         Try
@@ -28,8 +28,23 @@ Public Class ArticleJobsTests
             Main.fDB.Undo.Undo()
             Assert.False(Main.fDB.ArticleExists(ID))
             gFocusItem = FocusItem.Contents
+            Assert.NotEqual("Redo edit text", Main.fDB.Undo.NextRedoActionDescription())
             CallMember(Main, "Redo_Click", Main, EventArgs.Empty)
             Assert.True(Main.fDB.ArticleExists(ID))
+
+            ' Typing undone in the contents box, as Mono's box takes Ctrl+Z itself.
+            Main.ShowItemGivenID(Work, True)
+            gFocusItem = FocusItem.Contents
+            Dim Box As RichTextBox = Main.txtContents.Editor
+            Box.Select(0, 0)
+            For Each Key As Char In "typed "
+                GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) _
+                    .Invoke(Box, {Message.Create(Box.Handle, &H102, New IntPtr(AscW(Key)), IntPtr.Zero)})
+            Next
+            Box.Undo()
+            Assert.Equal("Redo edit text", Main.miRedo.Text)
+            CallMember(Main, "Redo_Click", Main, EventArgs.Empty)
+            Assert.StartsWith("typed work notes", Box.Text)
         Finally
             CallMember(Main, "CloseFile")
         End Try

@@ -61,6 +61,50 @@ Public Class FileJobsTests
     End Sub
 
     <Fact>
+    Public Sub RestoreShowsTheRestoredContentsAndAnEditKeepsThem()
+        Dim Work, Projects As Integer
+        Dim Main As frmMain = OpenInMainForm(NewSampleFile(Work, Projects))
+        Try
+            Dim First As Integer = Main.txtContents.ArticleID
+            Main.fDB.PutContents(First, RTF_Subs.MakeRTF("backed up notes"), "", -1, "")
+            Dim BackupFile As String = Backup(Main)
+            Main.txtContents.SetContents(RTF_Subs.MakeRTF("notes after the backup"), First, "")
+            Main.mContentsChanged = True
+
+            ' File > Restore: Yes to its warning, the backup chosen in the file dialog, OK to its
+            ' message.
+            Dim Chooser As Form = CType(GetType(FileDialog).GetField("form", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Main.dlgOpen), Form)
+            Dim Ticker As New System.Windows.Forms.Timer With {.Interval = 200}
+            AddHandler Ticker.Tick, Sub()
+                                        Dim Dialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(F) F.Modal)
+                                        If Dialog Is Nothing Then Exit Sub
+                                        If Dialog Is Chooser Then
+                                            For Each Name As String In {"fileNameComboBox", "openSaveButton"}
+                                                Dim Part As Control = CType(GetType(FileDialog).GetField(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Main.dlgOpen), Control)
+                                                If TypeOf Part Is Button Then CType(Part, Button).PerformClick() Else Part.Text = BackupFile
+                                            Next
+                                        Else
+                                            Dialog.AcceptButton.PerformClick()
+                                        End If
+                                    End Sub
+            Ticker.Start()
+            CallMember(Main, "Restore")
+            Ticker.Dispose()
+            Assert.Equal(First, Main.txtContents.ArticleID)
+            Assert.Contains("backed up notes", Main.txtContents.GetText())
+
+            Main.txtContents.txtContents.txtContents.txtContents.SelectedText = "edited "
+            Main.mContentsChanged = True
+            Main.SaveContents()
+            Dim Saved As String = RTF_Subs.RTFToPlainText(Main.fDB.GetContents(First, ""))
+            Assert.Contains("backed up notes", Saved)
+            Assert.DoesNotContain("after the backup", Saved)
+        Finally
+            CallMember(Main, "CloseFile")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ExportThenImportIntoANewFile()
         Dim Work, Projects As Integer
         Dim Main As frmMain = OpenInMainForm(NewSampleFile(Work, Projects))
