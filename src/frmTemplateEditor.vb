@@ -303,6 +303,7 @@ Public Class frmTemplateEditor
                 For i = 0 To lst.Count - 1
                     If FieldName(lst.Item(i).Text).ToLower = fldname.ToLower Then
                         MsgBox("That field already exists. Please choose a different name.")
+                        Continue While
                     End If
                 Next
                 lst = Nothing

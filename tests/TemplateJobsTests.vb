@@ -57,7 +57,7 @@ Public Class TemplateJobsTests
     End Sub
 
     <Fact>
-    Public Sub NewFieldOfAFieldsNameIsTold()
+    Public Sub NewFieldOfAFieldsNameIsToldAndAskedAgain()
         Dim Meeting As New Templates.Template
         Meeting.Fields.Add("Date")
         Meeting.Fields.Add("Notes")
@@ -65,8 +65,9 @@ Public Class TemplateJobsTests
         Dim Editor As New frmTemplateEditor
         Editor.SetTemplate(Meeting)
 
-        Dim Messages = Answering(Sub() CallMember(Editor, "btnNew_Click", Editor, EventArgs.Empty), "notes", "")
+        Dim Messages = Answering(Sub() CallMember(Editor, "btnNew_Click", Editor, EventArgs.Empty), "notes", "", "Agenda")
         Assert.Equal({"That field already exists. Please choose a different name."}, Messages)
+        Assert.Equal({"Date", "Notes", "Agenda"}, Enumerable.Range(0, Meeting.Fields.Count).Select(Function(i) Meeting.Fields.Item(i).Name))
     End Sub
 
     <Fact>
