@@ -24,6 +24,9 @@ Public Class TextFormatting
     ''' of such a run. A call with Nothing sets the last run.
     ''' </summary>
     Private Sub SetFontRun(ByVal Rtb As RichTextBox, ByVal Index As Integer, ByVal NewFont As Font)
+        ' Mono's font setter also restyles the next line's first character when the selection
+        ' crosses a line break, and a line break holds no font there, so it ends a run unset.
+        If Rtb.SelectedText = vbLf Then NewFont = Nothing
         If Index <> mRunEnd Or Not Object.Equals(NewFont, mRunFont) Then
             If Not mRunFont Is Nothing Then
                 Rtb.SelectionStart = mRunStart
@@ -598,6 +601,8 @@ Public Class TextFormatting
   Public Function FontColor(ByVal Rtb As RichTextBox, ByVal Owner As IWin32Window) As Boolean
 
     Dim loColorDialog As ColorDialog
+    Dim liStart As Integer
+    Dim lsSelected As String
 
     FontColor = False
 
@@ -610,7 +615,18 @@ Public Class TextFormatting
       ' whatever button closes it.
       loColorDialog.Color = Rtb.SelectionColor
       loColorDialog.ShowDialog(Owner)
-      Rtb.SelectionColor = loColorDialog.Color
+      ' Mono's colour setter also colours the next line's first character when the selection
+      ' crosses a line break, so each line of the selection is coloured alone.
+      liStart = Rtb.SelectionStart
+      lsSelected = Rtb.SelectedText
+      For Each lsLine As String In Split(lsSelected, vbLf)
+        Rtb.SelectionStart = liStart
+        Rtb.SelectionLength = Len(lsLine)
+        If lsLine <> "" Or lsSelected = "" Then Rtb.SelectionColor = loColorDialog.Color
+        liStart += Len(lsLine) + 1
+      Next
+      Rtb.SelectionStart = liStart - Len(lsSelected) - 1
+      Rtb.SelectionLength = Len(lsSelected)
 
       loColorDialog.Dispose()
     End If
