@@ -27,6 +27,8 @@ Partial Public Class frmMain
         ' No article is shown now, so a file opened next loads its first article even where the IDs match.
         txtContents.ArticleID = 0
         HideListboxes()
+        ' Mono leaves the keyboard on a hidden list, which takes a key as typing into an empty list.
+        Me.Focus()
         DisableMenus()
         Me.Text = "NoteFiler 1.0"
     End Sub
