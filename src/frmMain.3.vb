@@ -297,8 +297,9 @@ Partial Public Class frmMain
             UpdateUndoMenuItem(fDB.Undo)
         End If
         ' Mono's text box takes Ctrl+Z itself, before the menu's shortcut, so Undo_Click does not
-        ' set the redo label that an undone edit gives.
-        UpdateRedoMenuItem(fDB.Undo)
+        ' set the redo label that an undone edit gives. The label is asked for only while the box
+        ' can redo or still names its edit, not from the file on every key typed.
+        If txtContents.CanRedo OrElse miRedo.Text = "Redo edit text" Then UpdateRedoMenuItem(fDB.Undo)
     End Sub
 
     Private Sub txtContents_ContentsGotFocus(ByVal sender As Object, ByVal e As ContentsBox.FilerTextboxEventArgs) Handles txtContents.ContentsGotFocus
