@@ -42,6 +42,7 @@ Public Class frmHelp
     Private Sub DetermineLinesOfText()
         Dim strHelp As String = Me.HelpText
         Dim lngHeight As Integer = 0
+        Dim lngWidth As Integer
         Dim g As Graphics = Me.infHelp.CreateGraphics
         Dim strSplit() As String
         Dim lngIndex As Integer
@@ -50,19 +51,21 @@ Public Class frmHelp
         If strHelp.Length > 0 Then
             ' Mono scales the form when it is built but leaves the pane (AutoScaleMode.None) at its
             ' designed size, so the pane is fitted below the strip again before it is measured. The
-            ' text wraps inside the pane's label, within its inset and padding, so lines are measured there.
+            ' text wraps inside the pane's label, within its inset and padding, so lines are
+            ' measured at that width.
             Me.infHelp.Size = New Size(Me.ClientSize.Width, Me.ClientSize.Height - Me.infHelp.Top)
+            lngWidth = Me.infHelp.lblLabel.DisplayRectangle.Width - (Me.infHelp.lblLabel.Padding.Left + Me.infHelp.lblLabel.Padding.Right)
             g.PageUnit = GraphicsUnit.Pixel
             strSplit = Split(strHelp, vbCrLf)
             For lngIndex = 0 To strSplit.GetUpperBound(0)
                 ' Blank lines are measured as "a" so they still take one line of height.
                 If strSplit(lngIndex) = "" Then
-                    lngHeight += CType(g.MeasureString("a", Me.infHelp.Font, Me.infHelp.lblLabel.DisplayRectangle.Width - (Me.infHelp.lblLabel.Padding.Left + Me.infHelp.lblLabel.Padding.Right), New StringFormat).Height, Integer)
+                    lngHeight += CType(g.MeasureString("a", Me.infHelp.Font, lngWidth, New StringFormat).Height, Integer)
                 Else
-                    lngHeight += CType(g.MeasureString(strSplit(lngIndex), Me.infHelp.Font, Me.infHelp.lblLabel.DisplayRectangle.Width - (Me.infHelp.lblLabel.Padding.Left + Me.infHelp.lblLabel.Padding.Right), New StringFormat).Height, Integer)
+                    lngHeight += CType(g.MeasureString(strSplit(lngIndex), Me.infHelp.Font, lngWidth, New StringFormat).Height, Integer)
                 End If
             Next lngIndex
-            lngHeight += CType(g.MeasureString("a", Me.infHelp.Font, Me.infHelp.lblLabel.DisplayRectangle.Width - (Me.infHelp.lblLabel.Padding.Left + Me.infHelp.lblLabel.Padding.Right), New StringFormat).Height, Integer)
+            lngHeight += CType(g.MeasureString("a", Me.infHelp.Font, lngWidth, New StringFormat).Height, Integer)
             lngIndex = Me.Height - Me.infHelp.Height
             Me.Height = lngIndex + lngHeight + Me.infHelp.Padding.Top + Me.infHelp.Padding.Bottom
         End If
