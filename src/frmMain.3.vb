@@ -293,6 +293,9 @@ Partial Public Class frmMain
         ' sets it from the database undo list.
         If txtContents.CanUndo Then
             miUndo.Text = "Undo edit text"
+            ' The focus handler may just have turned Undo off for an empty undo list.
+            miUndo.Enabled = True
+            tbUndo.Enabled = True
         Else
             UpdateUndoMenuItem(fDB.Undo)
         End If

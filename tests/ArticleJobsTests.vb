@@ -37,10 +37,7 @@ Public Class ArticleJobsTests
             gFocusItem = FocusItem.Contents
             Dim Box As RichTextBox = Main.txtContents.Editor
             Box.Select(0, 0)
-            For Each Key As Char In "typed "
-                GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) _
-                    .Invoke(Box, {Message.Create(Box.Handle, &H102, New IntPtr(AscW(Key)), IntPtr.Zero)})
-            Next
+            TypeInto(Box, "typed ")
             Box.Undo()
             Assert.Equal("Redo edit text", Main.miRedo.Text)
             CallMember(Main, "Redo_Click", Main, EventArgs.Empty)
@@ -48,6 +45,37 @@ Public Class ArticleJobsTests
         Finally
             CallMember(Main, "CloseFile")
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub TypingInAFileWithNoUndoStepsTurnsUndoOnAndUndoTakesItBack()
+        Dim Work, Projects As Integer
+        Dim Main As frmMain = OpenInMainForm(NewSampleFile(Work, Projects))
+        Try
+            Main.ShowItemGivenID(Work, True)
+            Dim Box As RichTextBox = Main.txtContents.Editor
+            Dim Before As String = Box.Text
+            CallMember(Main, "txtContents_ContentsGotFocus", Main.txtContents, New ContentsBox.FilerTextboxEventArgs(Work, ""))
+            Assert.False(Main.miUndo.Enabled)
+            Assert.False(Main.tbUndo.Enabled)
+            Box.Select(Before.Length, 0)
+            TypeInto(Box, " typed")
+            Assert.Equal("Undo edit text", Main.miUndo.Text)
+            Assert.True(Main.miUndo.Enabled)
+            Assert.True(Main.tbUndo.Enabled)
+            CallMember(Main, "Undo_Click", Main.tbUndo, EventArgs.Empty)
+            Assert.Equal(Before, Box.Text)
+        Finally
+            CallMember(Main, "CloseFile")
+        End Try
+    End Sub
+
+    ''' <summary>Key presses as the box gets them from the keyboard.</summary>
+    Private Shared Sub TypeInto(ByVal Box As RichTextBox, ByVal Text As String)
+        For Each Key As Char In Text
+            GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) _
+                .Invoke(Box, {Message.Create(Box.Handle, &H102, New IntPtr(AscW(Key)), IntPtr.Zero)})
+        Next
     End Sub
 
     <Fact>
