@@ -129,6 +129,7 @@ Public Class Contents
         If (mContentsType = ContentsTypes.Normal) Then
             If txtContents.txtContents.txtContents.CanUndo Then
                 txtContents.txtContents.txtContents.Undo()
+                txtContents.txtContents.txtContents.Invalidate() ' Mono's Undo does not repaint the box
             End If
         Else
             If txtTemplate.CanUndo Then

@@ -92,6 +92,8 @@ Public Class ContentsBox
     ''' </summary>
     Private Sub txtContents_KeyDown(sender As Object, e As KeyEventArgs) Handles txtContents.KeyDown
         Dim tvb As RichTextBox = DirectCast(sender, RichTextBox)
+        ' Mono's box undoes Ctrl+Z itself, after this event, and does not repaint what it removed.
+        If e.Control AndAlso e.KeyCode = Keys.Z Then tvb.Invalidate()
         If tvb.Multiline Then
             'handle any formatting shortcuts - Ctrl+B, Ctrl+I, Ctrl+U
             If e.Control And Not (e.Shift Or e.Alt) Then

@@ -489,6 +489,7 @@ Public Class Contents_Template
    End Function
    Public Sub Undo()
       CType(mFields(mCurrentEditorIndex).Editor.txtContents, TextBoxWithFormatting).Undo()
+      mFields(mCurrentEditorIndex).Editor.txtContents.Invalidate() ' Mono's Undo does not repaint the box
    End Sub
    Public Sub Redo()
       CType(mFields(mCurrentEditorIndex).Editor.txtContents, TextBoxWithFormatting).Redo()
