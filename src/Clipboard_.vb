@@ -162,7 +162,9 @@ Module Clipboard_
         ' Fetched once, outside the loop over names.
         DatabaseTemplates = GetLocalAndGlobalTemplates(frmMain.fDB, False, True, True)
 
-        For TemplateNdx = 0 To TemplateNames.GetUpperBound(0)
+        For TemplateNdx = TemplateNames.GetUpperBound(0) To 0 Step -1
+            ClipboardTemplateIndex = -1
+            DatabaseTemplateIndex = -1
 
             ' Get clipboard's Template for this template name (2012)
             With ClipboardTemplates
@@ -191,12 +193,13 @@ Module Clipboard_
                 If TemplateFieldsFromAExistInB(ClipboardTemplates.Item(ClipboardTemplateIndex), DatabaseTemplates.Item(DatabaseTemplateIndex)) Then
                     If TemplateNames.GetUpperBound(0) > 0 Then
                         ReDim NewNames(TemplateNames.GetUpperBound(0) - 1)
-                        For NewNamesNdx = 0 To ClipboardTemplateIndex - 1
+                        For NewNamesNdx = 0 To TemplateNdx - 1
                             NewNames(NewNamesNdx) = TemplateNames(NewNamesNdx)
                         Next
-                        For NewNamesNdx = ClipboardTemplateIndex To NewNames.GetUpperBound(0)
+                        For NewNamesNdx = TemplateNdx To NewNames.GetUpperBound(0)
                             NewNames(NewNamesNdx) = TemplateNames(NewNamesNdx + 1)
                         Next
+                        TemplateNames = NewNames
                     Else
                         TemplateNames = Nothing
                     End If

@@ -119,6 +119,17 @@ Public Class ArticleJobsTests
         Dim Work, Projects As Integer
         Dim Main As frmMain = OpenInMainForm(NewSampleFile(Work, Projects))
         Try
+            ' The tree's two articles use two templates of this file.
+            Dim ErrStr As String = ""
+            For Each Name As String In {"Meeting", "Recipe"}
+                Dim T As New Templates.Template
+                T.TemplateName = Name
+                T.Fields.Add("Notes")
+                Assert.True(Main.fDB.AddTemplate(T, Templates.TemplateLocations.LocalDB, -1, ErrStr), ErrStr)
+            Next
+            Main.fDB.PutAttachedTemplate(Projects, "Meeting", -1, ErrStr)
+            Main.fDB.PutAttachedTemplate(CInt(Main.fDB.AllChildrenOfParent(Projects, "ID", "").Rows(0)(0)), "Recipe", -1, ErrStr)
+
             Main.ShowItemGivenID(Projects, True)
             gFocusItem = FocusItem.Drawer
             Assert.True(Main.ClipboardCopy(True))
@@ -127,6 +138,8 @@ Public Class ArticleJobsTests
             Assert.Equal(2, Labels(Main.lstDrawer).Count(Function(Label) Label = "Projects" OrElse Label.StartsWith("Projects")))
             Dim Copy As Integer = Main.lstDrawer.lstList.Items.Cast(Of FilerListBox.FilerListItem).First(Function(Item) Item.ID <> Projects).ID
             Assert.Equal({"Plans"}, Main.fDB.AllChildrenOfParent(Copy, "Title", "").Rows.Cast(Of DataRow).Select(Function(Row) CStr(Row(0))).ToArray())
+            ' Templates the file holds with the same fields are not added again.
+            Assert.Equal({"Meeting", "Recipe"}, Main.fDB.ExecuteQuery("SELECT Name FROM Templates ORDER BY Name", ErrStr).Rows.Cast(Of DataRow).Select(Function(Row) CStr(Row(0))).ToArray())
         Finally
             CallMember(Main, "CloseFile")
         End Try
