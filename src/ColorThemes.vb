@@ -181,6 +181,7 @@ Public Class ColorThemes
 
         Dim sr As New System.IO.StreamReader(UserDataFolder() & "\Theme.data")
         If Not sr Is Nothing Then
+            Try
             Dim s As String = sr.ReadToEnd()
             ' An empty file leaves the current array as it is.
             If Len(s) > 0 Then
@@ -197,8 +198,10 @@ Public Class ColorThemes
             ' Count is taken from the array size, so it equals the number of entries read.
             Count = UBound(mThemes) + 1
 
+            Finally
             sr.Close()
             sr = Nothing
+            End Try
         End If
     End Sub
 
