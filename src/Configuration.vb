@@ -206,10 +206,13 @@ Public Class Configuration
                 If Err.Number = 0 Then
 
                     sw = File.CreateText(mName)
-                    For i = 1 To mLineCount
-                        sw.WriteLine(mData(i))
-                    Next i
-                    sw.Close()
+                    Try
+                        For i = 1 To mLineCount
+                            sw.WriteLine(mData(i))
+                        Next i
+                    Finally
+                        sw.Close()
+                    End Try
 
                     mOpened = False
                     Modified = False
@@ -224,6 +227,7 @@ Public Class Configuration
                 ' On an exception the configuration stays open and Modified stays True, so a later
                 ' CloseCfg call tries the write again.
                 MsgBox("Unable to update configuration file: " + ex.Message)
+                ErrStr = "Unable to update configuration file: " + ex.Message
             End Try
 
         Else
@@ -415,13 +419,13 @@ Public Class Configuration
             If FindSection(Section, ErrStr) Then
                 If Not FindEntry(Entry, Result, ErrStr) Then
                     'If it was not found, then put default value
-                    PutEntry(Section, Entry, CType(DefaultValue, Single), ErrStr)
+                    PutEntry(Section, Entry, CStr(DefaultValue), ErrStr)
                     If ErrStr <> "" Then Return False
                     Result = DefaultValue
                 End If
             Else
                 'Add section and entry if not found at all
-                PutEntry(Section, Entry, CType(DefaultValue, Single), ErrStr)
+                PutEntry(Section, Entry, CStr(DefaultValue), ErrStr)
                 If ErrStr <> "" Then Return False
                 Result = DefaultValue
             End If
@@ -811,6 +815,7 @@ Public Class Configuration
 
                         End If
 
+                        s2 = mData(mCurLine)
                         If Left(s2, 1) = "[" Or s2 = "" Then Exit Do
 
                     Loop
@@ -894,6 +899,7 @@ Public Class Configuration
 
                         End If
 
+                        s2 = mData(mCurLine)
                         If Left(s2, 1) = "[" Or s2 = "" Then Exit Do
 
                     Loop
@@ -975,6 +981,7 @@ Public Class Configuration
 
                         End If
 
+                        s2 = mData(mCurLine)
                         If Left(s2, 1) = "[" Or s2 = "" Then Exit Do
 
                     Loop
@@ -1058,6 +1065,7 @@ Public Class Configuration
 
                         End If
 
+                        s2 = mData(mCurLine)
                         If Left(s2, 1) = "[" Or s2 = "" Then Exit Do
 
                     Loop
@@ -1141,6 +1149,7 @@ Public Class Configuration
 
                         End If
 
+                        s2 = mData(mCurLine)
                         If Left(s2, 1) = "[" Or s2 = "" Then Exit Do
 
                     Loop
