@@ -25,7 +25,9 @@ Public Class ContentsToolbar
 
             ' Clears the band behind the panel so a border drawn at an earlier size or position
             ' does not remain.
-            Me.CreateGraphics.FillRectangle(New SolidBrush(Me.BackColor), New Rectangle(1, pnlToolbar.Top, Me.Width - 2, pnlToolbar.Height))
+            Using g As Graphics = Me.CreateGraphics(), br As New SolidBrush(Me.BackColor)
+                g.FillRectangle(br, New Rectangle(1, pnlToolbar.Top, Me.Width - 2, pnlToolbar.Height))
+            End Using
 
             Preferences.iCenterToolbars = False
             If Preferences.iCenterToolbars Then
@@ -42,7 +44,9 @@ Public Class ContentsToolbar
 
             Try
                 tbToolbar.BackColor = GlobalVars.gThemeColors.FaceNormal.Color
-                Call GraphicsSubs.DrawBorder(Me.CreateGraphics, rc, 7, GraphicsSubs.GraphicsBorderStyle.Rounded, Me.BackColor, GlobalVars.gThemeColors.BorderNormal.Color, GlobalVars.gThemeColors.FaceNormal.Color, False)
+                Using g As Graphics = Me.CreateGraphics()
+                    Call GraphicsSubs.DrawBorder(g, rc, 7, GraphicsSubs.GraphicsBorderStyle.Rounded, Me.BackColor, GlobalVars.gThemeColors.BorderNormal.Color, GlobalVars.gThemeColors.FaceNormal.Color, False)
+                End Using
 
             Catch ex As Exception
 
@@ -67,7 +71,9 @@ Public Class ContentsToolbar
     End Sub
 
     Public Sub UpdateAfterThemeChange()
-        Call PaintMe(Me, New System.Windows.Forms.PaintEventArgs(Me.CreateGraphics, Me.ClientRectangle))
+        Using g As Graphics = Me.CreateGraphics()
+            Call PaintMe(Me, New System.Windows.Forms.PaintEventArgs(g, Me.ClientRectangle))
+        End Using
     End Sub
 
     Private Sub ResizeToolbar()
