@@ -55,7 +55,7 @@ Public Class Contents_Normal
             'like a TextType.RTF contemts operator.  The differences
             'in behavior regarding templates are handled in the
             'TextModule class
-            mTextboxType = ContentsTypes.Normal
+            mTextboxType = Value
             ContentsBox_Resize(Me, New System.EventArgs())
         End Set
     End Property
@@ -136,6 +136,7 @@ Public Class Contents_Normal
             ' label. The box is placed right under it until the next Resize lays it out again with
             ' the 3-pixel gap.
             lblListName.Height = lNewFont.Height + 6
+            lNewFont.Dispose()
             txtContents.SetBounds(0, lblListName.Height, Me.Width, Me.Height - lblListName.Height)
         End Set
     End Property
@@ -175,7 +176,9 @@ Public Class Contents_Normal
     Public Sub UpdateAfterThemeChange()
         ' Runs the Paint handler at once so the parent's new color is taken up without waiting for
         ' a repaint. The handler never uses the event args.
-        Contents_Paint(Me, New System.Windows.Forms.PaintEventArgs(Me.CreateGraphics(), Me.ClientRectangle))
+        Using lGraphics As Graphics = Me.CreateGraphics()
+            Contents_Paint(Me, New System.Windows.Forms.PaintEventArgs(lGraphics, Me.ClientRectangle))
+        End Using
     End Sub
 
     Private Sub ContentsBox_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
