@@ -104,6 +104,9 @@ Public Class Contents_Template
          ' control of 305 gives LargeChange 495 and Maximum 990, so Value tops out near 495 and
          ' the last 305 pixels of the panel come into view.
          scrScroll.Maximum = (pnlContainer.Height - Me.Height) + scrScroll.LargeChange
+         If scrScroll.Value > pnlContainer.Height - Me.Height Then
+            scrScroll.Value = pnlContainer.Height - Me.Height
+         End If
          ' This is called directly so the panel top matches Value even when setting Maximum did
          ' not raise ValueChanged.
          scrScroll_ValueChanged(scrScroll, e)
@@ -336,7 +339,9 @@ Public Class Contents_Template
          ' which scrolls toward the top.
          Dim lngScrollLines As Integer = CInt(((e.Delta) * SystemInformation.MouseWheelScrollLines / 120))
          lngScrollY = 0
-         lngScrollY = CInt((lngScrollLines * MeasureStringHeight(Me.CreateGraphics, " ", Me.Font) / 2))
+         Using g As Graphics = Me.CreateGraphics
+            lngScrollY = CInt((lngScrollLines * MeasureStringHeight(g, " ", Me.Font) / 2))
+         End Using
          If lngScrollY <> 0 Then
             Dim ex As Exception
             Try
