@@ -70,13 +70,13 @@ Module Export
         If Filename <> "" AndAlso Dir(Filename) <> "" Then
             If Overwrite Then
                 ' Kill file if it exists already, so it doesn't get appended to
-                Try : Kill(Filename) : Catch ex As Exception : ErrStr = "Could not delete existing file. Backup failed: " & ex.Message : Return False : End Try
+                Try : Kill(Filename) : Catch ex As Exception : ErrStr = "Could not delete existing file. Backup failed: " & ex.Message : EndProgress("Press F1 for help.") : Return False : End Try
+            Else
+                EndProgress("Press F1 for help.") : Return False
             End If
         ElseIf Filename = "" Then
-            ErrStr = "No filename specified." : Return False
+            ErrStr = "No filename specified." : EndProgress("Press F1 for help.") : Return False
         End If
-        ' The file can still exist here only when Overwrite is False. In that case nothing is
-        ' written and the function returns False.
         If Dir(Filename) = "" Then
             FH = FileIO.FileSystem.OpenTextFileWriter(Filename, False, System.Text.Encoding.UTF8)               ' Overwrite old file
             If Not IsNothing(FH) Then                           ' Open text file FH
@@ -173,10 +173,10 @@ Module Export
                                                         'Write record [Level1]
                                                         WriteRecord(FH, 3, Level3, Contents, Template, TemplateForChildren, DateCreated, DateEdited, ID)
                                                     Catch
-                                                        ' At the deepest level a failed row ends the loop,
-                                                        ' so its remaining siblings are skipped too. The
-                                                        ' levels above skip only the failed node.
-                                                        Exit For
+                                                        ' At the deepest level a failed row is skipped and
+                                                        ' its siblings continue, as at the levels above,
+                                                        ' which skip only the failed node.
+                                                        Continue For
                                                     End Try
                                                     ' Processes pending window messages so the progress
                                                     ' display repaints and a cancel request can be seen
