@@ -120,7 +120,8 @@ Module ExportAsXML
                 If Not IsNothing(RS) Then
                     ' Only the first-level query's ErrStr is checked. The child queries below are
                     ' judged only by whether they return a table.
-                    If ErrStr = "" Then                                  ' Check if recordset load failure
+                    Exported = (ErrStr = "")
+                    If Exported Then                                  ' Check if recordset load failure
                         For Row = 0 To RS.Rows.Count - 1
                             If gUserCancelled Then Exit For
                             ' A value that cannot be converted, such as a DBNull column, throws
@@ -136,6 +137,7 @@ Module ExportAsXML
                                 DateEdited = RS.Rows(Row).Item(6)
 
                                 'Write record [Level1]
+                                DrawerName = "" : FolderName = "" : Level3 = ""
                                 UpdateXMLProgress(StartMessage, CabinetName, DrawerName, FolderName, Level3)
                                 WriteRecord(FH, 0, CabinetName, Contents, Template, TemplateForChildren, DateCreated, DateEdited)
                                 RS2 = fDB.AllChildrenOfParent(ID, "ID, Title, Contents, Template, TemplateForChildren, Created, Edited", "ORDER BY [Title] COLLATE NOCASE", ErrStr)
@@ -155,6 +157,7 @@ Module ExportAsXML
                                         DateEdited = RS2.Rows(Row2).Item(6)
 
                                         'Write record [Level1]
+                                        FolderName = "" : Level3 = ""
                                         UpdateXMLProgress(StartMessage, CabinetName, DrawerName, FolderName, Level3)
                                         WriteRecord(FH, 1, DrawerName, Contents, Template, TemplateForChildren, DateCreated, DateEdited)
                                         RS3 = fDB.AllChildrenOfParent(ID, "ID, Title, Contents, Template, TemplateForChildren, Created, Edited", "ORDER BY [Title] COLLATE NOCASE", ErrStr)
@@ -174,6 +177,7 @@ Module ExportAsXML
                                                 DateEdited = RS3.Rows(Row3).Item(6)
 
                                                 'Write record [Level1]
+                                                Level3 = ""
                                                 UpdateXMLProgress(StartMessage, CabinetName, DrawerName, FolderName, Level3)
                                                 WriteRecord(FH, 2, FolderName, Contents, Template, TemplateForChildren, DateCreated, DateEdited)
                                                 RS4 = fDB.AllChildrenOfParent(ID, "ID, Title, Contents, Template, TemplateForChildren, Created, Edited", "ORDER BY [Title] COLLATE NOCASE", ErrStr)
@@ -196,9 +200,8 @@ Module ExportAsXML
                                                         UpdateXMLProgress(StartMessage, CabinetName, DrawerName, FolderName, Level3)
                                                         WriteRecord(FH, 3, Level3, Contents, Template, TemplateForChildren, DateCreated, DateEdited)
                                                     Catch
-                                                        ' At the deepest level a failed row ends the loop,
-                                                        ' so its remaining siblings are skipped too.
-                                                        Exit For
+                                                        ' At the deepest level a failed row is skipped,
+                                                        ' and its remaining siblings continue.
                                                     End Try
                                                     ' Processes pending window messages so the status
                                                     ' text repaints and a cancel request can be seen at
@@ -218,9 +221,8 @@ Module ExportAsXML
                             Application.DoEvents()
                         Next
                     End If
-                    ' This is set even when the loops stopped early on cancel, so a partial file
-                    ' still counts as exported.
-                    Exported = True
+                    ' Exported is set before the loops, so a partial file from an early stop on
+                    ' cancel still counts as exported.
 
                     ' There is no EndProgress call here because no progress bar was started.
                     If EndMessage <> "" Then frmMain.SetStatusText(EndMessage)
