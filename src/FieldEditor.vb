@@ -106,24 +106,26 @@ Public Class FieldEditor
         MyBase.OnPaintBackground(e)
         Select Case FieldCategory
             Case FieldCategories.BodyText
-                Me.CreateGraphics.FillRectangle(New SolidBrush(Color.Lavender), Me.ClientRectangle)
+                e.Graphics.FillRectangle(Brushes.Lavender, Me.ClientRectangle)
             Case FieldCategories.General
-                Me.CreateGraphics.FillRectangle(New SolidBrush(Color.FromArgb(255, 228, 181)), Me.ClientRectangle)
+                Using b As New SolidBrush(Color.FromArgb(255, 228, 181))
+                    e.Graphics.FillRectangle(b, Me.ClientRectangle)
+                End Using
             Case FieldCategories.Title
-                Me.CreateGraphics.FillRectangle(New SolidBrush(Color.Beige), Me.ClientRectangle)
+                e.Graphics.FillRectangle(Brushes.Beige, Me.ClientRectangle)
         End Select
-        Me.CreateGraphics.DrawLine(New Pen(New SolidBrush(Color.Black), 1), 0, Me.ClientRectangle.Height - 1, Me.ClientRectangle.Width - 1, Me.ClientRectangle.Height - 1)
+        e.Graphics.DrawLine(Pens.Black, 0, Me.ClientRectangle.Height - 1, Me.ClientRectangle.Width - 1, Me.ClientRectangle.Height - 1)
 
 
     End Sub
     Private Sub FieldEditor_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
-        With Me.CreateGraphics
+        With e.Graphics
             ' Height is measured without the colon, which does not change it.
             Dim FontHeight As Integer = .MeasureString(FieldName, Me.Font).ToSize.Height
             ' Centres the label vertically. For example, a height of 151 and a text height of 15
             ' give Top 68.
             Dim Top As Integer = (Me.Height - FontHeight) / 2
-            .DrawString(FieldName & ":", Me.Font, New SolidBrush(Color.Black), New PointF(6, Top))
+            .DrawString(FieldName & ":", Me.Font, Brushes.Black, New PointF(6, Top))
         End With
     End Sub
 
@@ -131,7 +133,10 @@ Public Class FieldEditor
         Dim Right As Integer
         ' The label width plus a 6 pixel margin. DesiredLeft adds another 6, so a 50 pixel label
         ' gives 56 and then 62.
-        Dim Left As Integer = MeasureStringWidth(Me.CreateGraphics, FieldName & ":", Me.Font) + 6
+        Dim Left As Integer
+        Using g As Graphics = Me.CreateGraphics
+            Left = MeasureStringWidth(g, FieldName & ":", Me.Font) + 6
+        End Using
         Right = Me.Width - Left
         mDesiredLeft = Left + 6
 
