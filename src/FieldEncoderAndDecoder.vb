@@ -186,6 +186,15 @@ ReturnFalse:
                 End If
             Next
         Next
+        ' Fields not named keep their original order after the named ones.
+        Dim k As Integer = UBound(FieldsNamesInDesiredOrder) + 1
+        For j = 0 To Count - 1
+            If k < Count AndAlso Array.IndexOf(tData, mItems(j)) = -1 Then
+                tData(k) = mItems(j)
+                If k <> j Then ChangeOrder = True
+                k += 1
+            End If
+        Next
         For i = 0 To Count - 1
             mItems(i) = tData(i)
         Next
