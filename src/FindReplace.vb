@@ -97,7 +97,7 @@ Public Class FindReplace
         If Not IsNothing(mOptions) Then
             With mScope
                 Select Case .Records
-                    Case Scope.RecordScopes.All
+                    Case Scope.RecordScopes.All, Scope.RecordScopes.Current
                         If mScope.Labels Then
                             fd.CurrentFindLocation = FindLocations.Label
                         Else
@@ -129,7 +129,7 @@ Public Class FindReplace
                     Select Case fd.CurrentFindLocation
                         Case FindLocations.Label
                             Select Case mScope.Records
-                                Case Scope.RecordScopes.All
+                                Case Scope.RecordScopes.All, Scope.RecordScopes.Current
                                     If mScope.Contents Then
                                         fd.CurrentFindLocation = FindLocations.Contents
                                     Else
@@ -148,7 +148,7 @@ Public Class FindReplace
                             End Select
                         Case FindLocations.Contents
                             Select Case mScope.Records
-                                Case Scope.RecordScopes.All
+                                Case Scope.RecordScopes.All, Scope.RecordScopes.Current
                                     fd.CurrentFindLocation = FindLocations.NextRecord
                                 Case Scope.RecordScopes.Selection
                                     fd.CurrentFindLocation = FindLocations.NextRecord
@@ -434,6 +434,10 @@ Public Class FindReplace
                 If .ReplaceData.LabelChanged Then
                     .ReplaceData.LabelChanged = False
                     frmMain.fDB.PutLabel(.ReplaceData.ArticleID, .LabelRTB.Text, "", .UndoID, Err)
+                    If Err <> "" Then
+                        MsgBox(Err)
+                        .Canceled = True
+                    End If
                     'need to update the listbox item label too since no repaint has occurred
                     DirectCast(FilerListBoxGivenFilerListLevel(CurrentFilerListType).lstList.SelectedItem, FilerListBox.FilerListItem).Label = .LabelRTB.Text
                     FilerListBoxGivenFilerListLevel(CurrentFilerListType).Refresh()
@@ -444,9 +448,17 @@ Public Class FindReplace
                     ' current field taken from the box.
                     If .TemplateName = "" Then
                         frmMain.fDB.PutContents(.ReplaceData.ArticleID, .ContentsRTB.Rtf, "", .UndoID, Err)
+                        If Err <> "" Then
+                            MsgBox(Err)
+                            .Canceled = True
+                        End If
                     Else
                         .FED(.FieldIndex).RTF = .ContentsRTB.Rtf
                         frmMain.fDB.PutContents(.ReplaceData.ArticleID, .FED.JoinFields, "", .UndoID, Err)
+                        If Err <> "" Then
+                            MsgBox(Err)
+                            .Canceled = True
+                        End If
                     End If
                 End If
             End With
@@ -595,7 +607,7 @@ Public Class FindReplace
                         ' Disposes whichever boxes are assigned at the time, including those
                         ' passed in through Find.
                         LabelRTB.Dispose()
-                        ContentsRTB.Dispose()
+                        If Not IsNothing(ContentsRTB) Then ContentsRTB.Dispose()
                     End If
                 End If
                 Me.disposedValue = True
