@@ -902,7 +902,7 @@ Module GlobalVars
 
 									' The deleted-field choices are collected only while the first
 									' row is processed, and only for fields that hold text. Their
-									' indexes are then reused for every later row.
+									' choices are then reused for every later row.
 									For nfi As Integer = 0 To fed.Count - 1
 										NewFieldIdx = NewFED.FieldIndexGivenName(fed(nfi).FieldName)
 										If NewFieldIdx = -1 Then
@@ -946,8 +946,10 @@ Module GlobalVars
 										' Discarded fields need no merge; they disappear because
 										' NewFED was built from the template's fields only.
 										If DeletedFields(dfi).Delete = True Then Continue For
+										Dim OldIdx As Integer = fed.FieldIndexGivenName(DeletedFields(dfi).OldField)
+										If OldIdx = -1 Then Continue For
 										Dim NewStr As String = RTF_Subs.StripRTFWrapper(NewFED(DeletedFields(dfi).NewFieldIndex).RTF)
-										Dim OldStr As String = RTF_Subs.StripRTFWrapper(fed(DeletedFields(dfi).OldFieldIndex).RTF)
+										Dim OldStr As String = RTF_Subs.StripRTFWrapper(fed(OldIdx).RTF)
 										NewStr = RTF_Subs.RTFIntro & NewStr & "\par " & OldStr & "}"
 										Dim LocalEditor As RichTextBox = frmMain.txtConverter
 										LocalEditor.Clear()
@@ -1088,7 +1090,11 @@ Module GlobalVars
 					.SelectionStart = .SelectionStart - 1
 					ExtraCharacterCount = 1
 				End If
-				SpaceIdx = s.LastIndexOf(" ", .SelectionStart - 1) + 1
+				If .SelectionStart > 0 Then
+					SpaceIdx = s.LastIndexOf(" ", .SelectionStart - 1) + 1
+				Else
+					SpaceIdx = 0
+				End If
 				If SpaceIdx >= 0 Then
 					Num = .SelectionStart - SpaceIdx
 					.SelectionStart = SpaceIdx
