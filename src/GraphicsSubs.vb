@@ -50,7 +50,7 @@ Module GraphicsSubs
 
         DrawRoundedBorder(g, Rect, 4, BackColor, BackColor, BorderColor, FilerBorderStyles.Flat, FillInterior)
 
-        Dim P As Pen = New Pen(New SolidBrush(PaddingColor), 1)
+        Dim P As Pen = New Pen(PaddingColor, 1)
 
         With g
             ' Each pass moves one pixel further in on every side. With a width of 100, depth 0
@@ -66,6 +66,7 @@ Module GraphicsSubs
                 .DrawRectangle(P, X, Y, Rect.Width - W, Rect.Height - H)
             Next
         End With
+        P.Dispose()
     End Sub
 
     ''' <summary>
@@ -154,6 +155,9 @@ Module GraphicsSubs
                 Draw3DBorder(g, Rnd1, CornerRadius - 1, InteriorColor, BorderColor, Style)
             End If
         End With
+        P.Dispose()
+        BackBrush.Dispose()
+        InteriorBrush.Dispose()
     End Sub
 
     Private Sub DrawThinRoundedBorder(ByVal g As System.Drawing.Graphics, ByVal Rect As Rectangle, ByVal CornerRadius As Integer, ByVal InteriorColor As System.Drawing.Color, ByVal BorderColor As System.Drawing.Color, ByVal Style As FilerBorderStyles)
@@ -253,6 +257,8 @@ Module GraphicsSubs
             .DrawLine(PDark, X2, Y1 + CornerRadius, X2, Y2 - CornerRadius)
 
         End With
+        PLight.Dispose()
+        PDark.Dispose()
     End Sub
 
     ''' <summary>
@@ -301,6 +307,8 @@ Module GraphicsSubs
             Next
 
         End With
+        P1.Dispose()
+        P2.Dispose()
 
     End Sub
 
@@ -315,11 +323,11 @@ Module GraphicsSubs
 
         'Raised means Light on Left/Top.  Lower means Dark on Left/Top...
         If (Raised = True) Then
-            Light = New Pen(New SolidBrush(LightColor), 1)
-            Dark = New Pen(New SolidBrush(DarkColor), 1)
+            Light = New Pen(LightColor, 1)
+            Dark = New Pen(DarkColor, 1)
         Else
-            Light = New Pen(New SolidBrush(DarkColor), 1)
-            Dark = New Pen(New SolidBrush(LightColor), 1)
+            Light = New Pen(DarkColor, 1)
+            Dark = New Pen(LightColor, 1)
         End If
 
         Dim X1 As Integer = Rect.Left
@@ -336,6 +344,8 @@ Module GraphicsSubs
             .DrawLine(Dark, X1 + 1, Y2, X2, Y2)
             .DrawLine(Dark, X2, Y1 + 1, X2, Y2)
         End With
+        Light.Dispose()
+        Dark.Dispose()
     End Sub
 
 
@@ -419,8 +429,9 @@ Module GraphicsSubs
         For y = y1 To y2
             SC = ScaleColor(StartColor, EndColor, Factor)
             Factor += Factor2
-            P = New Pen(New SolidBrush(SC))
+            P = New Pen(SC)
             g.DrawLine(P, x1, y, x2, y)
+            P.Dispose()
         Next
     End Sub
 
