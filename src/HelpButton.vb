@@ -85,6 +85,10 @@ Partial Public Class HelpButton
 
         If (Button And 1) > 0 Then
             mLeftMouseButtonState = tbMouseButtonStates.tbMouseButtonDown
+            If mDisabled = False AndAlso mButtonState <> tbButtonStates.tbButtonDown Then
+                mButtonState = tbButtonStates.tbButtonDown
+                Refresh()
+            End If
         End If
         If (Button And 2) > 0 Then
             mRightMouseButtonState = tbMouseButtonStates.tbMouseButtonDown
@@ -159,6 +163,10 @@ Partial Public Class HelpButton
 
         If (Button And 1) > 0 Then
             mLeftMouseButtonState = tbMouseButtonStates.tbMouseButtonUp
+            If mButtonState = tbButtonStates.tbButtonDown Then
+                mButtonState = tbButtonStates.tbButtonHot
+                Refresh()
+            End If
         End If
         If (Button And 2) > 0 Then
             mRightMouseButtonState = tbMouseButtonStates.tbMouseButtonUp
@@ -206,29 +214,31 @@ Partial Public Class HelpButton
 
         ' Draw the frame depending on the
         ' current state of the button.
-        Dim grfx As Graphics = CreateGraphics()
+        Dim grfx As Graphics = eventArgs.Graphics
         Dim rct As Rectangle = ClientRectangle
+        Using lightPen As New Pen(mLight3DColor), darkPen As New Pen(mDark3DColor)
         Select Case mButtonState
             Case tbButtonStates.tbButtonDisabled
 
             Case tbButtonStates.tbButtonDown
                 ' Dark outline with light right and bottom edges looks sunken; the Hot case swaps
                 ' the colors to look raised.
-                grfx.DrawRectangle(New Pen(New SolidBrush(mDark3DColor)), ClientRectangle)
+                grfx.DrawRectangle(darkPen, ClientRectangle)
                 ' DrawRectangle on the client area puts its right and bottom edges at 18, outside
                 ' an 18-pixel control, so those edges are drawn again at 17.
-                grfx.DrawLine(New Pen(New SolidBrush(Me.mLight3DColor)), rct.Right - 1, rct.Top, rct.Right - 1, rct.Bottom)
-                grfx.DrawLine(New Pen(New SolidBrush(Me.mLight3DColor)), rct.Left, rct.Bottom - 1, rct.Right, rct.Bottom - 1)
+                grfx.DrawLine(lightPen, rct.Right - 1, rct.Top, rct.Right - 1, rct.Bottom)
+                grfx.DrawLine(lightPen, rct.Left, rct.Bottom - 1, rct.Right, rct.Bottom - 1)
 
             Case tbButtonStates.tbButtonHot
-                grfx.DrawRectangle(New Pen(New SolidBrush(mLight3DColor)), ClientRectangle)
-                grfx.DrawLine(New Pen(New SolidBrush(mDark3DColor)), rct.Right - 1, rct.Top, rct.Right - 1, rct.Bottom)
-                grfx.DrawLine(New Pen(New SolidBrush(mDark3DColor)), rct.Left, rct.Bottom - 1, rct.Right, rct.Bottom - 1)
+                grfx.DrawRectangle(lightPen, ClientRectangle)
+                grfx.DrawLine(darkPen, rct.Right - 1, rct.Top, rct.Right - 1, rct.Bottom)
+                grfx.DrawLine(darkPen, rct.Left, rct.Bottom - 1, rct.Right, rct.Bottom - 1)
 
             Case tbButtonStates.tbButtonNormal
 
                 ' No frame or 3D effect here
         End Select
+        End Using
 
     End Sub
 #End Region
