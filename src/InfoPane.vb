@@ -24,14 +24,18 @@ Public Class InfoPane
             lblLabel.BackColor = Value
             mFaceColor = Value
             ' Repaints at once with the new colour.
-            InfoPane_Paint(Me, New PaintEventArgs(Me.CreateGraphics, Me.ClientRectangle))
+            Using g As Graphics = Me.CreateGraphics
+                InfoPane_Paint(Me, New PaintEventArgs(g, Me.ClientRectangle))
+            End Using
         End Set
     End Property
 
     Private Sub PaintInfoPane()
         lblLabel.SetBounds(2, 2, Width - 4, Height - 4)
         ' The border fill uses the label's BackColor so the interior matches the label.
-        DrawBorder(Me.CreateGraphics, Me.ClientRectangle, 4, GraphicsBorderStyle.Rounded, Me.BackColor, Color.Black, lblLabel.BackColor, False)
+        Using g As Graphics = Me.CreateGraphics
+            DrawBorder(g, Me.ClientRectangle, 4, GraphicsBorderStyle.Rounded, Me.BackColor, Color.Black, lblLabel.BackColor, False)
+        End Using
     End Sub
 
     Private Sub InfoPane_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
