@@ -178,7 +178,7 @@ Public Class MRU_List
                         Path = "..." & Right$(Path, RemLen)
                     Else
                         Path = "..."
-                        NamePart = "\..." & Right$(NamePart, RemLen - 10)
+                        NamePart = "\..." & Right$(NamePart, MaxLength - (Len(Disp) + 7))
                     End If
                 End If
             Else
@@ -217,7 +217,7 @@ Public Class MRU_List
                             ' A 45-character text with its first "\" at position 10 leaves a
                             ' 35-character name and a 9-character folder cut to 1, giving 1 +
                             ' 4 + 35 = 40.
-                            Path = Left$(Path, MaxLength - (Len(NamePart) + 4)) & "...\"
+                            Path = Left$(Path, Math.Max(0, MaxLength - (Len(NamePart) + 4))) & "...\"
                         End If
                     ElseIf nPos = 0 Then
                         '* There is no Disp, and there is no \ in the path.
