@@ -110,7 +110,7 @@ Module Preferences
             ' Both locations end in Preferences.ini, so renaming the whole old folder to the new
             ' path turns the old file into the current one. This must run before the new folder is
             ' created below, because Directory.MoveTo fails when the target already exists.
-            If .Exists Then .Directory.MoveTo(GetSpecialFolderPath(CSIDL_LOCAL_APPDATA) & PrefsPath)
+            If .Exists AndAlso Not System.IO.Directory.Exists(GetSpecialFolderPath(CSIDL_LOCAL_APPDATA) & PrefsPath) Then .Directory.MoveTo(GetSpecialFolderPath(CSIDL_LOCAL_APPDATA) & PrefsPath)
         End With
 
         If iDefaultFolder = "" Then

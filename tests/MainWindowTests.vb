@@ -8,6 +8,13 @@ Public Class MainWindowTests
     Public Sub StartWithFileListsCabinetsAndSelectingOneFillsItsDrawers()
         Dim Work, Projects As Integer
         Dim FileName As String = NewSampleFile(Work, Projects)
+        ' The preferences of the older version still stand beside the current ones.
+        Dim Older As String = Path.Combine(Path.GetDirectoryName(FileName), "Fabrikam Labs", "Filer 4.0")
+        Directory.CreateDirectory(Older)
+        File.WriteAllText(Path.Combine(Older, "Preferences.ini"), "")
+        Directory.CreateDirectory(Path.Combine(Path.GetDirectoryName(FileName), "Fabrikam Labs", "NoteFiler 1"))
+        ' The start's first step, here where an error reaches the test.
+        Preferences.LoadPreferences()
         Dim Main As frmMain = MainForm()
         GlobalVars.gStartupFile = FileName
         Try
