@@ -503,6 +503,7 @@ Partial Public Class Print
 
                 Next k
 
+                Fnt.Dispose()
                 Fnt = Nothing
 
             Next i
@@ -521,6 +522,8 @@ Partial Public Class Print
             End If
 
         End If
+
+        gr.Dispose()
 
     End Sub
 
@@ -682,6 +685,15 @@ Partial Public Class Print
         mCurReportLine = 0
         mPageNo = 0
 
+        ' Preview graphics start at the page corner; printer graphics start at the printable area.
+        If e.PrintAction = Printing.PrintAction.PrintToPreview Then
+            mHardMarginX = 0
+            mHardMarginY = 0
+        Else
+            mHardMarginX = CInt(mPRT.PrinterSettings.DefaultPageSettings.HardMarginX)
+            mHardMarginY = CInt(mPRT.PrinterSettings.DefaultPageSettings.HardMarginY)
+        End If
+
     End Sub
 
     Private Function StyleRunContainsText(ByVal SR As StyleRun, ByVal Text As String) As Boolean
@@ -738,6 +750,10 @@ Partial Public Class Print
             '' Get the current line to print
             p = mReportLines(i)
 
+            If IsNothing(p) Then
+                Exit For
+            End If
+
             ''
             '' Create new page before printing
             '''''''''''''''''''''''''''''''''''
@@ -761,7 +777,7 @@ Partial Public Class Print
                 ' starts 3 below the rule.
                 Y += p.SpaceBeforeLine
 
-                gr.DrawLine(New Pen(New SolidBrush(System.Drawing.Color.Black), 1.0),
+                gr.DrawLine(Drawing.Pens.Black,
                             New Point(PrinterX(p.Indent), PrinterY(Y)),
                             New Point(PrinterX(mPageAttr.PageWidth - mPageAttr.RightMargin), PrinterY(Y)))
 
@@ -775,6 +791,7 @@ Partial Public Class Print
 
                 '' Print text on line
                 If Not IsNothing(Fnt) Then
+                    Fnt.Dispose()
                     Fnt = Nothing
                 End If
 
@@ -787,7 +804,7 @@ Partial Public Class Print
 
                     If Not IsNothing(Fnt) Then
 
-                        gr.DrawString(Segment.Text, Fnt, New SolidBrush(Drawing.Color.Black),
+                        gr.DrawString(Segment.Text, Fnt, Drawing.Brushes.Black,
                             New PointF(PrinterX(X), PrinterY(Y)))
                         X += MeasureStringWidth(gr, Segment.Text, Fnt)
 
@@ -798,17 +815,20 @@ Partial Public Class Print
             Next
 
             '' Increment vertical space to account for font height
+            If IsNothing(Fnt) Then
+                Fnt = New Font(p.FontName, p.FontSize)
+            End If
+
             If Not IsNothing(Fnt) Then
-                ' Fnt is cleared for every segment. The height, bottom rule and spacing here apply
-                ' only when the line's last segment is not a tab, and a line with no segments adds
-                ' nothing.
+                ' Fnt is cleared for every segment, so a line that is empty or ends with a tab
+                ' uses the line's plain font for the height, bottom rule and spacing here.
                 Y += MeasureStringHeight(gr, "X", Fnt)
 
                 If p.PrintBottomLine Then
                     ' The rule is drawn 6 below the text height. SpaceAfterLine and then
                     ' SpaceAfter are both added beneath it.
                     Y += 3
-                    gr.DrawLine(New Pen(New SolidBrush(System.Drawing.Color.Black), 1.0),
+                    gr.DrawLine(Drawing.Pens.Black,
                             New Point(PrinterX(p.Indent), PrinterY(Y + 3)),
                     New Point(PrinterX(mPageAttr.PageWidth - mPageAttr.RightMargin), PrinterY(Y + 3)))
                     Y += CInt(p.SpaceAfterLine)
@@ -816,7 +836,13 @@ Partial Public Class Print
 
                 Y += CInt(p.SpaceAfter)
 
+                Fnt.Dispose()
+                Fnt = Nothing
+
             End If
+
+            ' This line has been drawn, so the next page starts after it.
+            mCurReportLine = i + 1
 
             '' See if it will fit
             If Y > BottomMargin Then
@@ -828,8 +854,8 @@ Partial Public Class Print
         e.HasMorePages = False
 
         ' mReportLineCount holds the last index. A loop that runs to the end leaves mCurReportLine
-        ' equal to it, so no further page is requested.
-        If mReportLineCount > 0 AndAlso mCurReportLine < mReportLineCount Then
+        ' one past it, so no further page is requested.
+        If mReportLineCount > 0 AndAlso mCurReportLine <= mReportLineCount Then
             e.HasMorePages = True
         End If
 
@@ -880,7 +906,7 @@ Partial Public Class Print
         With ReportOpts.PageLayout
 
             ' Center the title
-            gr.DrawString(ReportOpts.Title, Fnt, New SolidBrush(Drawing.Color.Black),
+            gr.DrawString(ReportOpts.Title, Fnt, Drawing.Brushes.Black,
                     New PointF(PrinterX(PageHalfWidth + LeftEdge), PrinterY(HeaderY)))
 
             If .NumberPages Then
@@ -888,7 +914,7 @@ Partial Public Class Print
                 Width = MeasureStringWidth(e.Graphics, CStr(mPageNo), Fnt)
                 X = mPageAttr.PageWidth - mPageAttr.RightMargin - Width
 
-                gr.DrawString(Str(mPageNo), Fnt, New SolidBrush(Drawing.Color.Black),
+                gr.DrawString(CStr(mPageNo), Fnt, Drawing.Brushes.Black,
                         New PointF(PrinterX(X), PrinterY(HeaderY)))
 
             End If
@@ -898,7 +924,7 @@ Partial Public Class Print
                 ' The named format follows the system's short date setting.
                 Time = Format(Now, "Short Date")
 
-                gr.DrawString(Time, Fnt, New SolidBrush(Drawing.Color.Black),
+                gr.DrawString(Time, Fnt, Drawing.Brushes.Black,
                     New PointF(PrinterX(PageLeft), PrinterY(HeaderY)))
 
             End If
@@ -909,8 +935,12 @@ Partial Public Class Print
         TopMargin = mPageAttr.TopMargin
 
         ' Underline the title
-        gr.DrawLine(New Pen(New SolidBrush(Drawing.Color.Black), 2.0),
-                PrinterX(PageLeft), PrinterY(TopMargin), PrinterX(RightEdge), PrinterY(TopMargin))
+        Using HeaderPen As New Pen(Drawing.Color.Black, 2.0)
+            gr.DrawLine(HeaderPen,
+                    PrinterX(PageLeft), PrinterY(TopMargin), PrinterX(RightEdge), PrinterY(TopMargin))
+        End Using
+
+        Fnt.Dispose()
 
         CurY = mPageAttr.TopMargin + 3
 
