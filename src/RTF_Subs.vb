@@ -499,7 +499,7 @@ Module RTF_Subs
             FontDat.FontIndex = lngLargestFontIndex
         End If
 
-        strAdd = CreateFontTableEntry(FontDat, FontDat.FontIndex)
+        strAdd = CreateFontTableEntry(FontDat, If(FindHighestFontIndex, FontDat.FontIndex, 0))
         ' Drops the table's closing brace, appends the entry and closes it again; FontTable must
         ' end in "}" and is changed for the caller.
         FontTable = FontTable.Substring(0, FontTable.Length - 1) & strAdd & "}"
@@ -600,8 +600,8 @@ Module RTF_Subs
 
             ' Each later match overrides an earlier one; with no match the family stays "fnil".
             If strSplitIt(lngIndex).IndexOf("froman") <> -1 Then aFontData(lngIndex).Family = "froman"
-            If strSplitIt(lngIndex).IndexOf("fswiss") <> -1 Then aFontData(lngIndex).Family = "fmodern"
-            If strSplitIt(lngIndex).IndexOf("fmodern") <> -1 Then aFontData(lngIndex).Family = "froman"
+            If strSplitIt(lngIndex).IndexOf("fswiss") <> -1 Then aFontData(lngIndex).Family = "fswiss"
+            If strSplitIt(lngIndex).IndexOf("fmodern") <> -1 Then aFontData(lngIndex).Family = "fmodern"
             If strSplitIt(lngIndex).IndexOf("fscript") <> -1 Then aFontData(lngIndex).Family = "fscript"
             If strSplitIt(lngIndex).IndexOf("fdecor") <> -1 Then aFontData(lngIndex).Family = "fdecor"
             If strSplitIt(lngIndex).IndexOf("ftech") <> -1 Then aFontData(lngIndex).Family = "ftech"
@@ -626,6 +626,7 @@ Module RTF_Subs
 
         If SplitFonts.Length = 1 Then
             strIndex = FontIndexGivenFontName(SplitFonts(0).FontName, MainFontTable)
+            If strIndex = "" Then strIndex = SplitFonts(0).FontIndex.ToString
             ' With a single-font snippet, "\f<index>" goes in front of every "\fs" so runs that
             ' name only a size also pick up the main table's font.
             RTF = RTF.Replace("\fs", "\f" & strIndex & "\fs")
@@ -642,14 +643,15 @@ Module RTF_Subs
                 Try
                     ' An index is matched only when followed by "\" or a space, so remapping \f1
                     ' leaves \f10 and \f12 alone.
-                    RTF = RTF.Replace("\f" & SplitFonts(lngIndex).FontIndex & "\", "\f" & strIndex & "\")
-                    RTF = RTF.Replace("\f" & SplitFonts(lngIndex).FontIndex & " ", "\f" & strIndex & " ")
+                    RTF = RTF.Replace("\f" & SplitFonts(lngIndex).FontIndex & "\", "\f<remap>" & strIndex & "\")
+                    RTF = RTF.Replace("\f" & SplitFonts(lngIndex).FontIndex & " ", "\f<remap>" & strIndex & " ")
                 Catch ex As Exception
 
                 End Try
 
             End If
         Next
+        RTF = RTF.Replace("\f<remap>", "\f")
 
         Return MainFontTable
     End Function
