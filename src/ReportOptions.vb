@@ -83,7 +83,7 @@ Public Class ReportOptions
             ' matching key are skipped.
             Dim Info() As String = Split(Config, "=")
             If Info(0) = "HeaderFont" Then HeaderFont = Info(1)
-            If Info(0) = "HeaderFontSize" Then HeaderFontSize = CInt(Info(1))
+            If Info(0) = "HeaderFontSize" Then HeaderFontSize = CSng(Info(1))
             If Info(0) = "ReportScope" Then
                 ' Scope values above 1 are read as 1. A saved 2 (CurrentSelectionWithChildren)
                 ' loads as CurrentSelection.
