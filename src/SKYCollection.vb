@@ -111,7 +111,7 @@ Public Class SKYCollection
         ElseIf Not IsNothing(After) Then
             AfterIndex = IndexOf(After)
             TargetIndex = AfterIndex + 1
-            If TargetIndex < 0 Then DoIt = False
+            If AfterIndex < 0 Then DoIt = False
         End If
         If DoIt = True Then
             Item = New SKYCollectionObject
@@ -158,6 +158,7 @@ Public Class SKYCollection
         If Count > 0 AndAlso Index >= 0 AndAlso Index < Count Then
             RemoveIndex = Index
             Item = mItems(Index)
+            Item.Index = RemoveIndex
         Else
             RemoveIndex = -1
             Item = Nothing
