@@ -46,8 +46,7 @@ Public Class SSGroupBox
     Private Sub PaintMe()
         Try
             If Not Me.IsDisposed Then
-                Dim Gr As System.Drawing.Graphics = Me.CreateGraphics
-                Dim SF As New System.Drawing.StringFormat
+                Using Gr As System.Drawing.Graphics = Me.CreateGraphics, SF As New System.Drawing.StringFormat
 
                 Dim BackColor As System.Drawing.Color
                 Dim BorderColor As System.Drawing.Color
@@ -76,16 +75,20 @@ Public Class SSGroupBox
                 ' Must follow DrawBorder and SetTextRect: it overdraws the border's top edge in
                 ' the control's back colour across the caption width, opening the gap the caption
                 ' sits in.
-                Gr.DrawLine(New System.Drawing.Pen(New System.Drawing.SolidBrush(Me.BackColor)), _
+                Using LinePen As New System.Drawing.Pen(Me.BackColor)
+                Gr.DrawLine(LinePen, _
                         mTextRect.Left, _
                         BorderRect.Top, _
                         mTextRect.Right, _
                         BorderRect.Top)
+                End Using
 
-                Dim BrushOne As New System.Drawing.SolidBrush(TextColor)
+                Using BrushOne As New System.Drawing.SolidBrush(TextColor)
 
                 ' Ampersands are dropped so mnemonic markers are not drawn as text.
                 Gr.DrawString(Me.Text.Replace("&", ""), Me.Font, BrushOne, New System.Drawing.Rectangle(mTextRect.Left, mTextRect.Top, mTextRect.Width + 5, mTextRect.Height), SF)
+                End Using
+                End Using
 
             End If
         Catch ex As Exception
