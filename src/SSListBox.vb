@@ -64,6 +64,7 @@ Public Class SSListBox
         Else
             GraphicsSubs.DrawBorder(Gr, BorderRect, 4, GraphicsSubs.GraphicsBorderStyle.Rounded, Me.BackColor, gThemeColors.BorderNormal.Color, gThemeColors.TextBackColor.Color, True)
         End If
+        Gr.Dispose()
     End Sub
 
     Private Sub SSTextBox_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.GotFocus
