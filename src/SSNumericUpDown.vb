@@ -135,6 +135,8 @@ Public Class SSNumericUpDown
         Else
             GraphicsSubs.DrawBorder(Gr, BorderRect, 3, GraphicsSubs.GraphicsBorderStyle.Rounded, Me.BackColor, BorderColor, gThemeColors.TextBackColor.Color, True)
         End If
+
+        Gr.Dispose()
     End Sub
 
     Private Sub SSNumericUpDown_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles nudControl.LostFocus
