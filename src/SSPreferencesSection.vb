@@ -21,6 +21,7 @@ Public Class SSPreferencesSection
     Private Sub ResizeMe()
         Dim Gr As System.Drawing.Graphics = Me.CreateGraphics
         Dim Height As Integer = MeasureStringHeight(Gr, Me.Text, Me.Font)
+        Gr.Dispose()
 
         ' Setting Height raises Resize, which repaints and calls this again; the check stops the
         ' repeat.
@@ -34,12 +35,15 @@ Public Class SSPreferencesSection
 
         Dim Gr As System.Drawing.Graphics = Me.CreateGraphics
         Dim Height As Integer = MeasureStringHeight(Gr, Me.Text, Me.Font)
-        Dim OpaqueBack As New Pen(New SolidBrush(gThemeColors.BorderNormal.Color))
+        Dim OpaqueBack As New Pen(gThemeColors.BorderNormal.Color)
         Gr.DrawLine(OpaqueBack, 0, Me.Height - 1, Me.Width, Me.Height - 1)
         ' The caption uses the system window text colour, not the theme, and ignores the enabled
         ' state.
         Dim BrushOne As Brush = New SolidBrush(SystemColors.WindowText)
         Gr.DrawString(Me.Text, Me.Font, BrushOne, New Rectangle(0, 5, Me.Width, Height))
+        BrushOne.Dispose()
+        OpaqueBack.Dispose()
+        Gr.Dispose()
     End Sub
 
     Private Sub SSPreferencesSection_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
