@@ -50,7 +50,9 @@ Public Class SSRadioButton
 
     Private Sub DrawText()
         Dim g As Graphics = CreateGraphics()
-        g.FillRectangle(New SolidBrush(Me.BackColor), mTextRect)
+        Dim BgBr As New SolidBrush(Me.BackColor)
+        g.FillRectangle(BgBr, mTextRect)
+        BgBr.Dispose()
         Dim FgBr As SolidBrush
         If Me.Enabled Then
             FgBr = New SolidBrush(GlobalVars.gThemeColors.TextNormal.Color)
@@ -61,12 +63,15 @@ Public Class SSRadioButton
         ' drawing, including doubled ones.
         g.DrawString(MyBase.Text.Replace("&", ""), Font, FgBr, mTextRect)
         If mHasFocus = True Then
-            Dim P As New Pen(New SolidBrush(Color.DarkGray))
+            Dim P As New Pen(Color.DarkGray)
             P.DashStyle = Drawing2D.DashStyle.Dot
             ' DrawRectangle draws one pixel past the given width and height, so both are reduced
             ' by one to keep the right and bottom edges inside mTextRect.
             g.DrawRectangle(P, New Rectangle(mTextRect.Left, mTextRect.Top, mTextRect.Width - 1, mTextRect.Height - 1))
+            P.Dispose()
         End If
+        FgBr.Dispose()
+        g.Dispose()
     End Sub
 
     Private Sub DrawPixel(ByVal g As Graphics, ByVal p As Brush, ByVal x As Integer, ByVal y As Integer)
@@ -83,9 +88,9 @@ Public Class SSRadioButton
         Dim SmoothPen3 As Brush = New SolidBrush(Color.FromArgb(220, 220, 220))
         Dim FgPen As Pen
         If Me.Enabled Then
-            FgPen = New Pen(New SolidBrush(Color.Black))
+            FgPen = New Pen(Color.Black)
         Else
-            FgPen = New Pen(New SolidBrush(GlobalVars.gThemeColors.TextDisabled.Color))
+            FgPen = New Pen(GlobalVars.gThemeColors.TextDisabled.Color)
         End If
 
         'Row=0
@@ -115,6 +120,9 @@ Public Class SSRadioButton
         DrawPixel(g, SmoothPen3, x + 6, y + 5)
         DrawPixel(g, SmoothPen3, x + 5, y + 6)
 
+        SmoothPen3.Dispose()
+        FgPen.Dispose()
+        g.Dispose()
     End Sub
 
     Private Sub PaintMe()
@@ -131,7 +139,7 @@ Public Class SSRadioButton
 
         SSCommon.GetCtrlColors(Me, Me.Enabled, mHasFocus, mMouseState, mBackColor, mBorderColor, mTextColor, mFaceColor)
 
-        Dim FgPen As New Pen(New SolidBrush(mBorderColor))
+        Dim FgPen As New Pen(mBorderColor)
         Dim FaceBrush As New SolidBrush(mFaceColor)
 
         ' Changing BackColor makes the control repaint and call PaintMe again, so the value is
@@ -140,6 +148,9 @@ Public Class SSRadioButton
 
         g.DrawEllipse(FgPen, o_rect)
         g.FillEllipse(FaceBrush, fRect)
+        FgPen.Dispose()
+        FaceBrush.Dispose()
+        g.Dispose()
 
         ' The dot is drawn after the face fill, otherwise the fill would cover it.
         If mChecked = True Then
