@@ -74,6 +74,7 @@ Public Class SSRichTextBox
         DrawBorder(g, BorderRect, i_Corner, _
                           GraphicsBorderStyle.Rounded, _
                           o_BorderColor, o_FaceColor, o_BackColor, False)
+        g.Dispose()
 
     End Sub
 
