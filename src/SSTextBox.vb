@@ -96,6 +96,7 @@ Public Class SSTextBox
         ' Multiline boxes get a wider rounded border.
         If Me.Multiline Then Border = 4
         GraphicsSubs.DrawBorder(Graphics, bnds, Border, GraphicsSubs.GraphicsBorderStyle.Rounded, mFaceColor2, mBorderColor, mFaceColor, False)
+        Graphics.Dispose()
     End Sub
 
     Private Sub SSTextBox_GotFocus(ByVal sender As Object, _
