@@ -79,7 +79,7 @@ Public Class TextButton
             mBorderDark = value
             ' Each colour and style setter repaints the background at once by calling
             ' OnPaintBackground directly.
-            OnPaintBackground(New System.Windows.Forms.PaintEventArgs(CreateGraphics, ClientRectangle))
+            RepaintBackground()
         End Set
     End Property
     Public Property BorderLight() As Color
@@ -88,7 +88,7 @@ Public Class TextButton
         End Get
         Set(ByVal value As Color)
             mBorderLight = value
-            OnPaintBackground(New System.Windows.Forms.PaintEventArgs(CreateGraphics, ClientRectangle))
+            RepaintBackground()
         End Set
     End Property
     Public Property FaceColor() As Color
@@ -97,7 +97,7 @@ Public Class TextButton
         End Get
         Set(ByVal value As Color)
             mFaceColor = value
-            OnPaintBackground(New System.Windows.Forms.PaintEventArgs(CreateGraphics, ClientRectangle))
+            RepaintBackground()
         End Set
     End Property
     Public Property FaceColor2() As Color
@@ -106,7 +106,7 @@ Public Class TextButton
         End Get
         Set(ByVal value As Color)
             mFaceColor2 = value
-            OnPaintBackground(New System.Windows.Forms.PaintEventArgs(CreateGraphics, ClientRectangle))
+            RepaintBackground()
         End Set
     End Property
     Public Property SelectedFaceColor() As Color
@@ -115,7 +115,7 @@ Public Class TextButton
         End Get
         Set(ByVal value As Color)
             mSelectedFaceColor = value
-            OnPaintBackground(New System.Windows.Forms.PaintEventArgs(CreateGraphics, ClientRectangle))
+            RepaintBackground()
         End Set
     End Property
     Public Property SelectedFaceColor2() As Color
@@ -124,7 +124,7 @@ Public Class TextButton
         End Get
         Set(ByVal value As Color)
             mSelectedFaceColor2 = value
-            OnPaintBackground(New System.Windows.Forms.PaintEventArgs(CreateGraphics, ClientRectangle))
+            RepaintBackground()
         End Set
     End Property
     Public Property ButtonBorderStyle() As TextButtonBorderStyle
@@ -133,7 +133,7 @@ Public Class TextButton
         End Get
         Set(ByVal value As TextButtonBorderStyle)
             mButtonBorderStyle = value
-            OnPaintBackground(New System.Windows.Forms.PaintEventArgs(CreateGraphics, ClientRectangle))
+            RepaintBackground()
         End Set
     End Property
     Public Property ButtonStyle() As TextButtonStyle
@@ -142,7 +142,7 @@ Public Class TextButton
         End Get
         Set(ByVal value As TextButtonStyle)
             mButtonStyle = value
-            OnPaintBackground(New System.Windows.Forms.PaintEventArgs(CreateGraphics, ClientRectangle))
+            RepaintBackground()
         End Set
     End Property
 #End Region
@@ -191,11 +191,20 @@ Public Class TextButton
 #End Region
 
 #Region "Private Methods"
+    Private Sub RepaintBackground()
+        Using g As Graphics = CreateGraphics()
+            OnPaintBackground(New System.Windows.Forms.PaintEventArgs(g, ClientRectangle))
+        End Using
+    End Sub
     Private Sub DrawFlatBackground(ByVal g As Graphics)
         If mSelected Then
-            g.FillRectangle(New SolidBrush(mSelectedFaceColor), ClientRectangle)
+            Using b As New SolidBrush(mSelectedFaceColor)
+                g.FillRectangle(b, ClientRectangle)
+            End Using
         Else
-            g.FillRectangle(New SolidBrush(mFaceColor), ClientRectangle)
+            Using b As New SolidBrush(mFaceColor)
+                g.FillRectangle(b, ClientRectangle)
+            End Using
         End If
     End Sub
     Private Sub DrawGradientBackground(ByVal g As Graphics)
@@ -219,7 +228,7 @@ Public Class TextButton
     ''' the face colours replace it.
     ''' </summary>
     Protected Overrides Sub OnPaintBackground(ByVal e As System.Windows.Forms.PaintEventArgs)
-        Dim g As Graphics = CreateGraphics()
+        Dim g As Graphics = e.Graphics
         Dim r As Rectangle = ClientRectangle
 
         Select Case mButtonStyle
@@ -232,13 +241,13 @@ Public Class TextButton
             Case TextButtonBorderStyle.None
                 ' just don't draw a border
             Case TextButtonBorderStyle.Rectangle
-                GraphicsSubs.DrawBorder(g, r, 0, GraphicsSubs.GraphicsBorderStyle.Square, Color.Red, Color.Black, mFaceColor, False)
+                GraphicsSubs.DrawBorder(g, r, 0, GraphicsSubs.GraphicsBorderStyle.Square, mBorderLight, mBorderDark, mFaceColor, False)
             Case TextButtonBorderStyle.RaisedRectangle
-                GraphicsSubs.DrawBorder(g, r, 0, GraphicsSubs.GraphicsBorderStyle.ThinSquareRaised, Color.Red, Color.Black, mFaceColor, False)
+                GraphicsSubs.DrawBorder(g, r, 0, GraphicsSubs.GraphicsBorderStyle.ThinSquareRaised, mBorderLight, mBorderDark, mFaceColor, False)
             Case TextButtonBorderStyle.RoundedRectangle
-                GraphicsSubs.DrawBorder(g, r, 4, GraphicsSubs.GraphicsBorderStyle.Rounded, Color.Black, Color.Red, mFaceColor, False)
+                GraphicsSubs.DrawBorder(g, r, 4, GraphicsSubs.GraphicsBorderStyle.Rounded, mBorderDark, mBorderLight, mFaceColor, False)
             Case TextButtonBorderStyle.RaisedRoundedRectangle
-                GraphicsSubs.DrawBorder(g, r, 4, GraphicsSubs.GraphicsBorderStyle.ThinRoundedRaised, Color.Red, Color.Black, mFaceColor, False)
+                GraphicsSubs.DrawBorder(g, r, 4, GraphicsSubs.GraphicsBorderStyle.ThinRoundedRaised, mBorderLight, mBorderDark, mFaceColor, False)
             Case TextButtonBorderStyle.BottomOnly
                 ' Bottom and Right lie just outside the client area, hence the -1 to land on the
                 ' last pixel row and column.
@@ -257,7 +266,7 @@ Public Class TextButton
   ''' </summary>
   Private Sub TextButton_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) _
       Handles MyBase.Paint
-    Dim g As Graphics = CreateGraphics()
+    Dim g As Graphics = e.Graphics
     Dim withFont As Font = Nothing
 
     If mSelected Then
@@ -281,10 +290,15 @@ Public Class TextButton
     Dim top% = (Height - StrSize) / 2
 
     If Enabled Then
-      g.DrawString(mText, withFont, New SolidBrush(Color.Black), New PointF(6, top))
+      Using b As New SolidBrush(Color.Black)
+        g.DrawString(mText, withFont, b, New PointF(6, top))
+      End Using
     Else
-      g.DrawString(mText, withFont, New SolidBrush(Color.FromArgb(70, 70, 70)), New PointF(6, top))
+      Using b As New SolidBrush(Color.FromArgb(70, 70, 70))
+        g.DrawString(mText, withFont, b, New PointF(6, top))
+      End Using
     End If
+    If withFont IsNot Font Then withFont.Dispose()
 
   End Sub
   ''' <summary>
@@ -295,8 +309,10 @@ Public Class TextButton
     If mHeight <> 0 Then
       Height = mHeight
     Else
-      Dim StrSize% = GlobalVars.MeasureStringHeight(CreateGraphics(), mText, Font)
-      Height = StrSize + 12
+      Using g As Graphics = CreateGraphics()
+        Dim StrSize% = GlobalVars.MeasureStringHeight(g, mText, Font)
+        Height = StrSize + 12
+      End Using
     End If
   End Sub
 
