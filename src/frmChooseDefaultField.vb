@@ -101,7 +101,15 @@ Public Class frmChooseDefaultField
             Next
         End If
 
-        ' Use the first field when no non-deleted field is multiline or allows RTF.
+        ' Use the first non-deleted field when no non-deleted field is multiline or allows RTF.
+        If Me.FieldIndex = -1 Then
+            For i = 0 To t.Fields.Count - 1
+                If Not t.Fields(i).Deleted Then
+                    Me.FieldIndex = i
+                    Exit For
+                End If
+            Next
+        End If
         If Me.FieldIndex = -1 Then Me.FieldIndex = 0
         lstFields.SelectedIndex = Me.FieldIndex
     End Sub
