@@ -52,7 +52,7 @@ Public Class frmFindAll
   End Sub
 
   Private Sub lstResults_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles lstResults.CellDoubleClick
-    frmMain.ShowItemGivenID(lstResults.Rows.Item(e.RowIndex).Cells(2).Value, False)
+    If e.RowIndex >= 0 Then frmMain.ShowItemGivenID(lstResults.Rows.Item(e.RowIndex).Cells(2).Value, False)
   End Sub
 
   Private Sub lstResults_CellMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles lstResults.CellMouseClick
@@ -157,7 +157,7 @@ Public Class frmFindAll
   End Function
 
   Private Sub GotoCurrentItem()
-    frmMain.ShowItemGivenID(lstResults.CurrentRow.Cells(2).Value, False)
+    If IsNothing(lstResults.CurrentRow) = False Then frmMain.ShowItemGivenID(lstResults.CurrentRow.Cells(2).Value, False)
   End Sub
 
   Private Sub btnGoTo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGoTo.Click
@@ -234,6 +234,7 @@ Public Class frmFindAll
       btnGoTo.Enabled = False
       lstResults.Enabled = False
       btnClose.Text = "Cancel"
+      Cancel = False
       Me.Cursor = Cursors.WaitCursor
       Dim ContentsPath As String = ""
       Dim FindWhat As String
