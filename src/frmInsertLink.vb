@@ -90,7 +90,7 @@ Public Class frmInsertLink
     ''' This plain button is the form's AcceptButton, so Enter runs the same handler as Insert.
     ''' </summary>
     Private Sub btnHiddenOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHiddenOK.Click
-        Me.btnOK_Click(sender, e)
+        If btnOK.Enabled Then Me.btnOK_Click(sender, e)
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
