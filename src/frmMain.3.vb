@@ -31,17 +31,23 @@ Partial Public Class frmMain
 #End Region
 
     Private Sub DrawPanelBorders()
-        SplitPanel1_Paint(Me, New PaintEventArgs(SplitPane.Panel1.CreateGraphics(), _
-                                                 SplitPane.Panel1.ClientRectangle))
-        SplitPanel2_Paint(Me, New PaintEventArgs(SplitPane.Panel2.CreateGraphics(), _
-                                                 SplitPane.Panel2.ClientRectangle))
+        Using g1 As System.Drawing.Graphics = SplitPane.Panel1.CreateGraphics()
+            SplitPanel1_Paint(Me, New PaintEventArgs(g1, _
+                                                     SplitPane.Panel1.ClientRectangle))
+        End Using
+        Using g2 As System.Drawing.Graphics = SplitPane.Panel2.CreateGraphics()
+            SplitPanel2_Paint(Me, New PaintEventArgs(g2, _
+                                                     SplitPane.Panel2.ClientRectangle))
+        End Using
     End Sub
     Private Sub SplitPanel1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles SplitPane.Panel1.Paint
         With SplitPane.Panel1
             If .BackColor <> gThemeColors.DialogBackColor.Color Then .BackColor = gThemeColors.DialogBackColor.Color
             RepositionListboxes()
-            DrawBorder(.CreateGraphics, .ClientRectangle, 7, GraphicsSubs.GraphicsBorderStyle.Rounded, Me.BackColor, _
-                       gThemeColors.BorderNormal.Color, gThemeColors.DialogBackColor.Color, True)
+            Using g As System.Drawing.Graphics = .CreateGraphics
+                DrawBorder(g, .ClientRectangle, 7, GraphicsSubs.GraphicsBorderStyle.Rounded, Me.BackColor, _
+                           gThemeColors.BorderNormal.Color, gThemeColors.DialogBackColor.Color, True)
+            End Using
         End With
     End Sub
 
@@ -164,6 +170,7 @@ Partial Public Class frmMain
             'Report wizard form is loaded
             frmRep.ShowDialog(Me)
             frmRep.Close()
+            frmRep.Dispose()
             frmRep = Nothing
         End If
 
@@ -444,7 +451,7 @@ Partial Public Class frmMain
         ' -1 means no earlier Move To destination is recorded.
         If gLastMoveToParentID <> -1 Then
             ID = ListboxSubs.CurrentID
-            If fDB.GetParent(ID) <> gLastMoveToParentID Then
+            If fDB.GetParent(ID) <> gLastMoveToParentID AndAlso ID <> gLastMoveToParentID Then
                 ' The moved article, the levels below it and the destination's level must fit
                 ' within the four list levels. With levels numbered 0 to 3, an article with one
                 ' level below it moved under a parent at level 2 gives 1 + 2 + 1 = 4 and is
@@ -459,7 +466,7 @@ Partial Public Class frmMain
                             "Cannot perform Move Again")
                 End If
             Else
-                'The Current Article is already directly below the destination Article.
+                'The Current Article is already directly below the destination Article, or is the destination itself.
                 MsgBox("You are trying to move the destination of the last Move To command to be a child Article" & _
                         " of itself. You cannot do this.")
             End If
@@ -750,7 +757,11 @@ Partial Public Class frmMain
                 BackupCounter = 0
                 Dim BackupMessage As String = ""
                 Backup(fDB.FileInfo.BackupFolder & "\" & fDB.FileInfo.NameOnly, ".flr_backup", False, True, BackupMessage)
-                SetStatusText("Backup Complete.")
+                If BackupMessage = "" Then
+                    SetStatusText("Backup Complete.")
+                Else
+                    SetStatusText(BackupMessage)
+                End If
             End If
         End If
 

@@ -163,6 +163,15 @@ Public Class ArticleJobsTests
             Assert.Equal(Home, Main.fDB.GetParent(Projects))
             Assert.Equal(Home, Main.lstCabinet.SelectedID())
             Assert.Equal({"Projects"}, Labels(Main.lstDrawer))
+
+            ' Move To Again with the destination itself selected is refused with the code's message.
+            Main.ShowItemGivenID(Home, True)
+            Dim Closer As New Timer With {.Interval = 100}
+            AddHandler Closer.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(F) F.Modal).ToList().ForEach(Sub(F) F.Close())
+            Closer.Start()
+            CallMember(Main, "MoveToAgain_Click", Main, EventArgs.Empty)
+            Closer.Stop()
+            Assert.Equal(0, Main.fDB.GetParent(Home))
         Finally
             dlgMoveToForm = Nothing
             CallMember(Main, "CloseFile")
