@@ -373,6 +373,7 @@ Partial Public Class frmMain
             If ErrInfo = "" Then
                 If MergeTable.Rows.Count > 0 Then
                     Dim f As New System.IO.StreamWriter(TempFile)
+                    Try
                     If Not IsNothing(f) Then
 
                         'Write the Flr_Export preamble. Include the currently set default templates.
@@ -431,6 +432,9 @@ Partial Public Class frmMain
                         f.Close()
                         f = Nothing
                     End If
+                    Finally
+                        If f IsNot Nothing Then f.Close()
+                    End Try
                 End If
             End If
             MergeTable.Dispose()
@@ -619,6 +623,7 @@ Partial Public Class frmMain
                     Kill(TempFile)
                 Catch UnExp As Exception
                     MsgBox("Could not delete temporary file '" & TempFile & "'. Cannot continue with merge: " & UnExp.Message)
+                    Exit Function
                 End Try
             End If
             TempFileInfo = Nothing
@@ -737,6 +742,7 @@ Partial Public Class frmMain
                                         ShowItemGivenID(CType(.Items(0), FilerListBox.FilerListItem).ID, False)
                                     End If
                                 End With
+                                MergeFile = True
 
                             End If
 
@@ -769,8 +775,6 @@ Partial Public Class frmMain
 
                         rows.Dispose()
                         rows = Nothing
-
-                        MergeFile = True
                     End If
                 Else
                     MsgBox(ErrStr)
