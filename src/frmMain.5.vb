@@ -62,7 +62,7 @@ Partial Public Class frmMain
 
                         ' This will ensure the first item in the cabinet listbox is selected
                         ' which will cause all of the lower listboxes and contents box to load...
-                        ListboxSubs.ListBoxGivenFilerListType(FilerListBox.FilerListLevel.ltCabinet).SelectedIndex = 0
+                        If ListboxSubs.ListBoxGivenFilerListType(FilerListBox.FilerListLevel.ltCabinet).Items.Count > 0 Then ListboxSubs.ListBoxGivenFilerListType(FilerListBox.FilerListLevel.ltCabinet).SelectedIndex = 0
 
                         ' Runs after MRU.Add, so the menu already includes this file.
                         UpdateRecentFilesMenuItems()
@@ -218,10 +218,14 @@ Partial Public Class frmMain
                                 ' Copy the file to the new document, overwriting one that exists if necessary...
                                 Try
                                     ' File.Copy without the overwrite flag throws if the target
-                                    ' still exists. The error is swallowed, and the fDB.IsOpen
-                                    ' check after OpenFile decides which message is shown.
+                                    ' still exists. On failure the original file is reopened and
+                                    ' the error is shown.
                                     File.Copy(FI1.FullName, FI2.FullName)
                                 Catch ex As Exception
+                                    OpenFile(FI1.FullName)
+                                    Application.UseWaitCursor = False
+                                    MsgBox("The file could not be copied: " & ex.Message)
+                                    Exit Function
                                 End Try
 
                                 ' The new copy becomes the open file; the original stays closed.
@@ -292,6 +296,7 @@ Partial Public Class frmMain
             Try
                 File.Copy(CurFile.FullName, SaveToFile.FullName)
             Catch ex As Exception
+                OpenFile(CurFile.FullName)
                 Application.UseWaitCursor = False
                 Return False
             End Try
@@ -795,6 +800,7 @@ Partial Public Class frmMain
 
         dlgMoveToForm.ShowDialog(Me)
         ShowItemGivenID(ListboxSubs.CurrentID())
+        dlgMoveToForm.Dispose()
         dlgMoveToForm = Nothing
 
     End Sub
