@@ -718,7 +718,7 @@ Partial Class frmMain
         '
         Me.miInsertPicture.Name = "miInsertPicture"
         Me.miInsertPicture.ShortcutKeys = CType(((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Shift) _
-            Or System.Windows.Forms.Keys.C), System.Windows.Forms.Keys)
+            Or System.Windows.Forms.Keys.G), System.Windows.Forms.Keys)
         Me.miInsertPicture.Size = New System.Drawing.Size(185, 22)
         Me.miInsertPicture.Text = "Picture"
         '
