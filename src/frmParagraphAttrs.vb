@@ -81,25 +81,25 @@ Public Class frmParagraphAttrs
         Return Windows.Forms.HorizontalAlignment.Left
     End Function
     Public Sub HangingIndentChanged(ByVal sender As Object, ByVal e As EventArgs) Handles nudHangingIndent.ValueChanged
-        mChangedProperties.HangingIndent = True
         If mIgnoreEvents Then Return
+        mChangedProperties.HangingIndent = True
         ' The same ChangedParagraphProperties instance goes out with every event and its flags are
         ' never cleared, so a handler sees every property touched so far.
         RaiseEvent ParagraphPropertyChanged(Me, New ParagraphPropertiesEventArgs(moEditor, nudLeftIndent.Value, nudRightIndent.Value, nudHangingIndent.Value, GetHorzAlignement(), mChangedProperties))
     End Sub
     Public Sub RightIndentChanged(ByVal sender As Object, ByVal e As EventArgs) Handles nudRightIndent.ValueChanged
-        mChangedProperties.RightIndent = True
         If mIgnoreEvents Then Return
+        mChangedProperties.RightIndent = True
         RaiseEvent ParagraphPropertyChanged(Me, New ParagraphPropertiesEventArgs(moEditor, nudLeftIndent.Value, nudRightIndent.Value, nudHangingIndent.Value, GetHorzAlignement(), mChangedProperties))
     End Sub
     Public Sub LeftIndentChanged(ByVal sender As Object, ByVal e As EventArgs) Handles nudLeftIndent.ValueChanged
-        mChangedProperties.LeftIndent = True
         If mIgnoreEvents Then Return
+        mChangedProperties.LeftIndent = True
         RaiseEvent ParagraphPropertyChanged(Me, New ParagraphPropertiesEventArgs(moEditor, nudLeftIndent.Value, nudRightIndent.Value, nudHangingIndent.Value, GetHorzAlignement(), mChangedProperties))
     End Sub
     Public Sub AlignmentChanged(ByVal sender As Object, ByVal e As EventArgs) Handles optCenter.CheckedChanged, optRight.CheckedChanged, optLeft.CheckedChanged
-        mChangedProperties.HorizAlignment = True
         If mIgnoreEvents Then Return
+        mChangedProperties.HorizAlignment = True
         RaiseEvent ParagraphPropertyChanged(Me, New ParagraphPropertiesEventArgs(moEditor, nudLeftIndent.Value, nudRightIndent.Value, nudHangingIndent.Value, GetHorzAlignement(), mChangedProperties))
     End Sub
     ReadOnly Property LeftIndent() As Integer
