@@ -6,11 +6,11 @@ Partial Class frmReplace
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
-            If disposing AndAlso components IsNot Nothing Then
+            If disposing Then
                 If Not mFindReplace Is Nothing Then
                     mFindReplace.Dispose()
                 End If
-                components.Dispose()
+                If components IsNot Nothing Then components.Dispose()
             End If
         Finally
             MyBase.Dispose(disposing)
