@@ -31,7 +31,7 @@ Public Class frmReplace
         InitializeOptions()
         mFindData = mFindReplace.Find(txtFindWhat.Text, mOpts, mScope, lblLabelRTF.RTB(), lblContentsRTF.RTB())
 
-        If mFindData.Canceled = False Then
+        If IsNothing(mFindData) OrElse mFindData.Canceled = False Then
 
             If Not IsNothing(mFindData) Then
 
