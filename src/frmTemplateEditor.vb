@@ -77,6 +77,7 @@ Public Class frmTemplateEditor
         ' These are reset on every load, so a form instance reused for another template starts
         ' without pending changes.
         Changed = False
+        FieldOrderChanged = False
         OKClicked = False
     End Sub
 
@@ -403,6 +404,7 @@ Public Class frmTemplateEditor
         Dim idx As Integer
         If NewFldName <> "" Then
             idx = lstFields.IndexOf(NewFldName)
+            If idx = -1 Then idx = lstFields.IndexOf(NewFldName & " (default)")
             ' The new name is checked against button text, so it must not match any existing
             ' button.
             If idx = -1 Then

@@ -68,6 +68,12 @@ Public Class TemplateJobsTests
         Dim Messages = Answering(Sub() CallMember(Editor, "btnNew_Click", Editor, EventArgs.Empty), "notes", "", "Agenda")
         Assert.Equal({"That field already exists. Please choose a different name."}, Messages)
         Assert.Equal({"Date", "Notes", "Agenda"}, Enumerable.Range(0, Meeting.Fields.Count).Select(Function(i) Meeting.Fields.Item(i).Name))
+
+        ' Nor is a field renamed to the name of the default field, whose button bears a suffix.
+        Editor.lstFields.SelectedIndex = 0
+        Messages = Answering(Sub() CallMember(Editor, "btnRename_Click", Editor, EventArgs.Empty), "Notes")
+        Assert.Equal({"A field with that name already exists."}, Messages)
+        Assert.Equal("Date", Meeting.Fields.Item(0).Name)
     End Sub
 
     <Fact>
