@@ -358,11 +358,14 @@ Public Class frmTemplateManager
                 End If
             End If
             If GoAhead Then
-                ' Memory and the list are updated before the database call, and strErr from the
-                ' delete is not checked.
-                mTemplates.Remove(TemplateName)
-                lstTemplates.Remove(strItem)
+                ' Memory and the list are updated only after the database delete reports no error.
                 frmMain.fDB.DeleteTemplate(TemplateName, TemplateLocation, frmMain.fDB.Undo.GetUndoID("Delete Template"), strErr)
+                If strErr = "" Then
+                    mTemplates.Remove(TemplateName)
+                    lstTemplates.Remove(strItem)
+                Else
+                    MsgBox(strErr)
+                End If
             End If
         End If
     End Sub
@@ -484,18 +487,26 @@ Public Class frmTemplateManager
                                 UpdateContentsWithAttachedTemplates(frmMain.fDB, t, UndoID)
                             End If
 
-                            ' Deleted fields are dropped before saving, and the in-memory entry
-                            ' gets the same cleaned text.
+                            ' Deleted fields are dropped before saving, and once saved the in-memory
+                            ' entry gets the same cleaned text; otherwise the stored one is reloaded.
                             t.FromString(t.ToStringWithNoDeletedFields, False)
 
                             frmMain.fDB.UpdateTemplate(t.TemplateName, t, UndoID, strErr)
-                            mTemplates.Item(i).FromString(t.ToStringWithNoDeletedFields, False)
+                            If strErr = "" Then
+                                mTemplates.Item(i).FromString(t.ToStringWithNoDeletedFields, False)
+                            Else
+                                MsgBox(strErr)
+                                Dim StoredTemplate As Templates.Template = frmMain.fDB.GetTemplate(t.TemplateName, .Location, strErr)
+                                If Not IsNothing(StoredTemplate) Then
+                                    mTemplates.Item(i).FromString(StoredTemplate.ToString, False)
+                                End If
+                            End If
 
                             ' The main editor is refreshed only when the current article is
                             ' attached to the edited template.
-                            If frmMain.fDB.GetAttachedTemplate(ListboxSubs.CurrentID()) = TemplateToLoad Then
+                            If frmMain.fDB.GetAttachedTemplate(ListboxSubs.CurrentID()) = t.TemplateName Then
                                 frmMain.txtContents.UpdateTemplate()
-                                frmMain.txtContents.SetContents(frmMain.fDB.GetContents(ListboxSubs.CurrentID(), TemplateToLoad), ListboxSubs.CurrentID(), TemplateToLoad)
+                                frmMain.txtContents.SetContents(frmMain.fDB.GetContents(ListboxSubs.CurrentID(), t.TemplateName), ListboxSubs.CurrentID(), t.TemplateName)
                             End If
 
                         End If
@@ -560,7 +571,10 @@ Public Class frmTemplateManager
         ' The global copy is rebuilt from the local template's text, then marked global.
         GlobalTemplate.FromString(mTemplates.Item(i).ToString, False)
         GlobalTemplate.Location = Templates.TemplateLocations.GlobalDB
-        frmMain.fDB.AddTemplate(GlobalTemplate, Templates.TemplateLocations.GlobalDB, UndoID, strErr)
+        If Not frmMain.fDB.AddTemplate(GlobalTemplate, Templates.TemplateLocations.GlobalDB, UndoID, strErr) Then
+            MsgBox("Could not update global template: " & strErr)
+            Exit Sub
+        End If
         For k = 0 To mTemplates.Count - 1
             With mTemplates.Item(k)
                 If .Location = Templates.TemplateLocations.GlobalDB Then
