@@ -80,8 +80,10 @@ Public Class SSCheckBox
         hGraphics = Me.CreateGraphics()
 
         ' Text background.
-        hGraphics.FillRectangle( _
-            New SolidBrush(BackColor), mTextRect)
+        Using hBackBrush As New SolidBrush(BackColor)
+            hGraphics.FillRectangle( _
+                hBackBrush, mTextRect)
+        End Using
 
         ' Text color.
         If (Me.Enabled) Then
@@ -98,7 +100,7 @@ Public Class SSCheckBox
 
         ' Draw the focus rectangle.
         If mHasFocus Then
-            Dim hPen As New Pen(New SolidBrush(Color.DarkGray))
+            Dim hPen As New Pen(Color.DarkGray)
             hPen.DashStyle = Drawing2D.DashStyle.Dot
             ' DrawRectangle covers Width+1 by Height+1 pixels, so one is taken off each to keep
             ' the dotted outline inside mTextRect.
@@ -106,7 +108,11 @@ Public Class SSCheckBox
                 New Rectangle(mTextRect.Left, _
                     mTextRect.Top, mTextRect.Width - 1, _
                     mTextRect.Height - 1))
+            hPen.Dispose()
         End If
+
+        hBrush.Dispose()
+        hGraphics.Dispose()
 
     End Sub
 
@@ -118,9 +124,9 @@ Public Class SSCheckBox
 
         ' First set the pen color.
         If Me.Enabled Then
-            hPen = New Pen(New SolidBrush(Color.Black))
+            hPen = New Pen(Color.Black)
         Else
-            hPen = New Pen(New SolidBrush(GlobalVars.gThemeColors.TextDisabled.Color))
+            hPen = New Pen(GlobalVars.gThemeColors.TextDisabled.Color)
         End If
 
         hGraphics = CreateGraphics()
@@ -154,6 +160,9 @@ Public Class SSCheckBox
 
         hGraphics.DrawLines(hPen, hPoint)
 
+        hPen.Dispose()
+        hGraphics.Dispose()
+
     End Sub
     ''' <summary>
     ''' The control is resized first so that the box is centred on the final Height.
@@ -181,7 +190,7 @@ Public Class SSCheckBox
             Me, Me.Enabled, mHasFocus, mMouseState, _
             mBackColor, mBorderColor, mTextColor, mFaceColor)
         hPen = _
-            New Pen(New SolidBrush(mBorderColor))
+            New Pen(mBorderColor)
         hBrush = _
             New SolidBrush(mFaceColor)
 
@@ -201,6 +210,10 @@ Public Class SSCheckBox
 
         ' Draw the text.
         DrawText()
+
+        hBrush.Dispose()
+        hPen.Dispose()
+        hGraphics.Dispose()
 
     End Sub
 
