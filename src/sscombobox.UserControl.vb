@@ -141,13 +141,15 @@ Public Class SSComboBox
     Private Sub DrawTriangle(ByVal Left As Integer, ByVal Top As Integer)
 
         Dim hGraphics As Graphics = Me.CreateGraphics
-        Dim hPen As New Pen(New SolidBrush(System.Drawing.SystemColors.GrayText))
+        Dim hPen As New Pen(System.Drawing.SystemColors.GrayText)
 
         ' DrawLine includes both endpoints, so the rows are 6, 4 and 2 pixels wide, a downward
         ' arrow standing in for the hidden drop-down button.
         hGraphics.DrawLine(hPen, Left, Top, Left + 5, Top)
         hGraphics.DrawLine(hPen, Left + 1, Top + 1, Left + 4, Top + 1)
         hGraphics.DrawLine(hPen, Left + 2, Top + 2, Left + 3, Top + 2)
+        hPen.Dispose()
+        hGraphics.Dispose()
 
     End Sub
 
@@ -204,6 +206,8 @@ Public Class SSComboBox
             End If
 
         End If
+
+        hGraphics.Dispose()
 
     End Sub
 
