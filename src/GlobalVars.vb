@@ -302,6 +302,7 @@ Module GlobalVars
 			Dim Line As String
 			Dim P() As String
 			Dim Nums() As String
+			Try
 			While Not SR.EndOfStream
 				Line = SR.ReadLine
 				P = Split(Line, "=")
@@ -422,7 +423,9 @@ Module GlobalVars
 						End With
 				End Select
 			End While
+			Finally
 			SR.Close()
+			End Try
 
 		End Sub
 	End Class
