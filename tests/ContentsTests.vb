@@ -1,5 +1,5 @@
 ''' <summary>
-''' The contents' editing jobs of issue 12 that need no mouse: a font colour, the big editor's
+''' The contents' editing jobs that need no mouse: a font colour, the big editor's
 ''' text and a selection made plain kept in the file once another article is shown.
 ''' </summary>
 Public Class ContentsTests

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The formatting commands of issue 12 on an article's contents, through the menu, shortcut and
+''' The formatting commands on an article's contents, through the menu, shortcut and
 ''' toolbar handlers that call them: the text stays as it was, the styles land on the chosen
 ''' characters and come back from the RTF that is saved, and nothing throws.
 ''' </summary>
@@ -37,7 +37,7 @@ Public Class FormattingTests
 
     ''' <summary>
     ''' Loads the contents as saved, as moving to another article and back does. The caret goes
-    ''' first to the start, where Mono's SelectAll in GetText needs it (issue 12, item 4). The text
+    ''' first to the start, where Mono's SelectAll in GetText needs it. The text
     ''' comes back as it was, with no empty line added by the final \par of Mono's RTF.
     ''' </summary>
     Private Sub Reload(ByVal Main As frmMain)

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The forms of issue 6 beneath their dialogs: the colour theme designer's save, the report
+''' The forms beneath their dialogs: the colour theme designer's save, the report
 ''' wizard's RTF file, and a template edit carried into an attached article.
 ''' </summary>
 Public Class FormsTests

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The template jobs of issue 14: renaming and adding fields in the template editor, deleting a
+''' The template jobs: renaming and adding fields in the template editor, deleting a
 ''' field above the default one, Update Global, and the fields' default values in a new note.
 ''' </summary>
 Public Class TemplateJobsTests
