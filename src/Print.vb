@@ -654,18 +654,12 @@ Partial Public Class Print
 
             If mPrintPreview Then
 
-                mHardMarginX = 0
-                mHardMarginY = 0
-
                 mPrtPreview.Document = mPRT
                 ' ShowDialog is modal, so the report lines stay in place while the preview is open
                 ' and are cleared only after it closes.
                 mPrtPreview.ShowDialog()
 
             Else
-                mHardMarginX = CInt(mPRT.PrinterSettings.DefaultPageSettings.HardMarginX)
-                mHardMarginY = CInt(mPRT.PrinterSettings.DefaultPageSettings.HardMarginY)
-
                 mPRT.Print()
 
             End If
