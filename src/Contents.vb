@@ -205,7 +205,8 @@ Public Class Contents
             oEncode = New FieldEncoderAndDecoder
             If Not oEncode Is Nothing Then
                 oEncode.SplitIntoFields(Contents)
-                If (oEncode.Count <> mCurrentTemplate.Fields.Count) Then
+                ' A template that the file no longer holds is detached the same way.
+                If IsNothing(mCurrentTemplate) OrElse oEncode.Count <> mCurrentTemplate.Fields.Count Then
                     MsgBox("The number of fields in this Article is different than the number of fields in the actual template. The template will be detached from the Article.")
                     ' This detaches the template in the database using an empty name and -1. The
                     ' three lines that follow also clear the name locally, so the Normal branch

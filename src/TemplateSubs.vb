@@ -56,8 +56,9 @@ Module TemplateSubs
             enc.SplitIntoFields(c)
             For j% = 0 To enc.Count - 1
               Dim fd As FieldEncoderAndDecoder.FieldData = enc(j)
-              ' Content fields are paired with template fields by position.
-              If Not t(j).AllowStyledText Then
+              ' Content fields are paired with template fields by position. A field that the
+              ' template does not hold, or a template that is gone, is left as it is.
+              If Not IsNothing(t) AndAlso Not IsNothing(t(j)) AndAlso Not t(j).AllowStyledText Then
                 fd.RTF = RTF_Subs.MakeDefaultValueRTF(fd.RTF, f, False)
                 ChangesWereMade = True
               End If

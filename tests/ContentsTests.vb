@@ -83,4 +83,29 @@ Public Class ContentsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ArticleWhoseTemplateIsGoneIsDetachedAndTheNextArticleLoads()
+        Dim Work, Projects As Integer
+        Dim Main As frmMain = OpenInMainForm(NewSampleFile(Work, Projects))
+        Try
+            Dim ErrStr As String = ""
+            Dim Meeting As New Templates.Template
+            Meeting.TemplateName = "Meeting"
+            Meeting.Fields.Add("Notes")
+            Assert.True(Main.fDB.AddTemplate(Meeting, Templates.TemplateLocations.LocalDB, -1, ErrStr), ErrStr)
+            Assert.True(Main.AttachTemplate(Work, "Meeting", -1, ErrStr), ErrStr)
+            ' The file still names the template on the article, but no longer holds it.
+            Main.fDB.ExecuteNonQuery("DELETE FROM Templates", ErrStr)
+
+            ' The code's message that the template will be detached is answered.
+            AnswerNextDialog(Sub(Dialog) Exit Sub)
+            Main.ShowItemGivenID(Work, True)
+            Assert.Equal("", Main.fDB.GetAttachedTemplate(Work))
+            Main.ShowItemGivenID(Projects, True)
+            Assert.Equal("projects notes", Main.txtContents.Editor.Text.TrimEnd(ControlChars.Lf))
+        Finally
+            CallMember(Main, "CloseFile")
+        End Try
+    End Sub
+
 End Class
