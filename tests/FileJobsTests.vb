@@ -113,9 +113,9 @@ Public Class FileJobsTests
         Try
             Assert.True(Filer_2012.Export.ExportFile(Main.fDB, Folder & "/sample", ".flr_export", True, "", "", False, ErrStr), ErrStr)
 
-            ' A 3.0 export and a tab-separated text (its first line a heading) beside it.
+            ' A 3.0 export and a tab-separated text, one article a line from its first, beside it.
             File.WriteAllLines(Folder & "/old.txt", {"NoteFiler 3.0 Export", " [[Garden]]", "Roses<Contents>:~B~red~b~ roses", vbTab & "Pruning"})
-            File.WriteAllLines(Folder & "/list.txt", {"Name" & vbTab & "Notes", "Apples" & vbTab & "sweet", "Pears" & vbTab & "ripe"})
+            File.WriteAllLines(Folder & "/list.txt", {"Apples" & vbTab & "sweet", "Pears" & vbTab & "ripe"})
 
             CallMember(Main, "CloseFile")
             OpenInMainForm(Folder & "/new.flr")
