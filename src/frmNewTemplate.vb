@@ -39,6 +39,13 @@ Public Class frmNewTemplate
         Hide()
     End Sub
 
+    ''' <summary>
+    ''' Closing while shown, by the window's close box, is taken as Cancel.
+    ''' </summary>
+    Private Sub frmNewTemplate_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+        If Visible Then mTemplateName = ""
+    End Sub
+
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Hide()
     End Sub

@@ -120,6 +120,37 @@ Public Class TemplateJobsTests
     End Sub
 
     <Fact>
+    Public Sub NewTemplateIsAddedByOKAndNotByTheCloseBox()
+        Dim Work, Projects As Integer
+        Dim Main As frmMain = OpenInMainForm(NewSampleFile(Work, Projects))
+        Try
+            Dim ErrStr As String = ""
+            Dim Manager As New frmTemplateManager
+            Manager.LoadTemplates(Main.fDB, True, True, True)
+            ' Templates > Manage templates > New, a name typed, and the dialog left as Leave does.
+            Dim NewTemplate = Sub(Leave As Action(Of frmNewTemplate))
+                                  Dim Ticker As New Timer With {.Interval = 100}
+                                  AddHandler Ticker.Tick, Sub()
+                                                              Dim Dialog = Application.OpenForms.OfType(Of frmNewTemplate)().FirstOrDefault(Function(F) F.Visible)
+                                                              If IsNothing(Dialog) Then Exit Sub
+                                                              Ticker.Stop()
+                                                              Dialog.txtTemplateName.Text = "Agenda"
+                                                              Leave(Dialog)
+                                                          End Sub
+                                  Ticker.Start()
+                                  CallMember(Manager, "btnNew_Click", Manager, EventArgs.Empty)
+                                  Ticker.Dispose()
+                              End Sub
+            NewTemplate(Sub(Dialog) Dialog.Close())
+            Assert.Null(Main.fDB.GetTemplate("Agenda", Templates.TemplateLocations.GlobalDB, ErrStr))
+            NewTemplate(Sub(Dialog) CallMember(Dialog, "btnOK_Click", Dialog, EventArgs.Empty))
+            Assert.NotNull(Main.fDB.GetTemplate("Agenda", Templates.TemplateLocations.GlobalDB, ErrStr))
+        Finally
+            CallMember(Main, "CloseFile")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub NewNotesTakeTheFieldsDefaultValues()
         Dim Work, Projects As Integer
         Dim Main As frmMain = OpenInMainForm(NewSampleFile(Work, Projects))
