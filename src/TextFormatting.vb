@@ -300,11 +300,14 @@ Public Class TextFormatting
       End If
 
       With Rtb
-        ' The event reports the paragraph and font state after the change.
-        RaiseEvent SelectionChanged(Me, _
-          New SelectionStatusEventArgs(.SelectionFont.Style, .SelectionFont.Name, .SelectionFont.Size, _
-              .SelectionAlignment, .SelectionBullet, (.SelectionCharOffset <> 0), (.SelectionCharOffset < 0), _
-              .SelectionColor))
+        ' The event reports the paragraph and font state after the change, where the selection
+        ' has one font.
+        If Not .SelectionFont Is Nothing Then
+          RaiseEvent SelectionChanged(Me, _
+            New SelectionStatusEventArgs(.SelectionFont.Style, .SelectionFont.Name, .SelectionFont.Size, _
+                .SelectionAlignment, .SelectionBullet, (.SelectionCharOffset <> 0), (.SelectionCharOffset < 0), _
+                .SelectionColor))
+        End If
       End With
 
     End If
@@ -322,7 +325,7 @@ Public Class TextFormatting
       LeftJustify = True
       Rtb.SelectionAlignment = HorizontalAlignment.Left
       With Rtb
-        RaiseEvent SelectionChanged(Me, New SelectionStatusEventArgs(.SelectionFont.Style, .SelectionFont.Name, .SelectionFont.Size, .SelectionAlignment, .SelectionBullet, (.SelectionCharOffset <> 0), (.SelectionCharOffset < 0), .SelectionColor))
+        If Not .SelectionFont Is Nothing Then RaiseEvent SelectionChanged(Me, New SelectionStatusEventArgs(.SelectionFont.Style, .SelectionFont.Name, .SelectionFont.Size, .SelectionAlignment, .SelectionBullet, (.SelectionCharOffset <> 0), (.SelectionCharOffset < 0), .SelectionColor))
       End With
     End If
 
@@ -339,7 +342,7 @@ Public Class TextFormatting
       CenterJustify = True
       Rtb.SelectionAlignment = HorizontalAlignment.Center
       With Rtb
-        RaiseEvent SelectionChanged(Me, New SelectionStatusEventArgs(.SelectionFont.Style, .SelectionFont.Name, .SelectionFont.Size, .SelectionAlignment, .SelectionBullet, (.SelectionCharOffset <> 0), (.SelectionCharOffset < 0), .SelectionColor))
+        If Not .SelectionFont Is Nothing Then RaiseEvent SelectionChanged(Me, New SelectionStatusEventArgs(.SelectionFont.Style, .SelectionFont.Name, .SelectionFont.Size, .SelectionAlignment, .SelectionBullet, (.SelectionCharOffset <> 0), (.SelectionCharOffset < 0), .SelectionColor))
       End With
     End If
 
@@ -353,7 +356,7 @@ Public Class TextFormatting
       RightJustify = True
       Rtb.SelectionAlignment = HorizontalAlignment.Right
       With Rtb
-        RaiseEvent SelectionChanged(Me, New SelectionStatusEventArgs(.SelectionFont.Style, .SelectionFont.Name, .SelectionFont.Size, .SelectionAlignment, .SelectionBullet, (.SelectionCharOffset <> 0), (.SelectionCharOffset < 0), .SelectionColor))
+        If Not .SelectionFont Is Nothing Then RaiseEvent SelectionChanged(Me, New SelectionStatusEventArgs(.SelectionFont.Style, .SelectionFont.Name, .SelectionFont.Size, .SelectionAlignment, .SelectionBullet, (.SelectionCharOffset <> 0), (.SelectionCharOffset < 0), .SelectionColor))
       End With
     End If
 

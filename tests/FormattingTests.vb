@@ -118,6 +118,24 @@ Public Class FormattingTests
     End Sub
 
     <Fact>
+    Public Sub AlignmentAndBulletsOnTextOfTwoFontsKeepTheText()
+        Dim Main As frmMain = ShowRecipe()
+        Try
+            ' The bold "Bread" and the plain rest: the selection has no one font.
+            Choose(Main, "Bread needs flour.")
+            Assert.Null(Main.txtContents.Editor().SelectionFont)
+            With Main.txtContents.tbContentsToolbar
+                For Each Button As ToolStripButton In {.miBullet, .miLeftJustify, .miCenter, .miRightJustify}
+                    CallMember(Main.txtContents, "tbContentsToolbar_ButtonClick", Button, EventArgs.Empty)
+                Next
+            End With
+            Assert.Equal(Text, Main.txtContents.Editor().Text)
+        Finally
+            CallMember(Main, "CloseFile")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SubscriptAtALineEndKeepsTheLines()
         Dim Main As frmMain = ShowRecipe()
         Try
