@@ -481,8 +481,9 @@ Public Class ReportGeneration
 
     ''' <summary>
     ''' Wraps text in a one-row, one-cell table shifted Indent inches from the left margin. The cell
-    ''' is the page width minus both margins and the contents indent: an 8.5 in page with 1 in
-    ''' margins and a 0.5 in indent gives 6 in, \trwWidth8640.
+    ''' is the page width as laid out (the long side in landscape) minus both margins and the
+    ''' contents indent: an 8.5 in page with 1 in margins and a 0.5 in indent gives 6 in,
+    ''' \trwWidth8640.
     ''' </summary>
     Private Function MakeTableRTF(ByVal Text As String, ByVal Indent As Single, _
                                   ByVal SpaceBefore As Double, ByVal SpaceAfter As Double, _
@@ -504,7 +505,7 @@ Public Class ReportGeneration
         sCellRTF &= "\trftsWidth3"
 
         With GlobalVars.goReportOpts.PageLayout
-            sCellWidth = CInt((.PageWidth - (.LeftMargin + .RightMargin + GlobalVars.goReportOpts.ContentsOptions.Indent)) * 1440).ToString
+            sCellWidth = CInt((mPageWidth - (.LeftMargin + .RightMargin + GlobalVars.goReportOpts.ContentsOptions.Indent)) * 1440).ToString
             sCellRTF &= "\trwWidth" & sCellWidth
         End With
         ' Padding is written only when nonzero; \trspdft3 and \trspdfb3 mark the values as twips.
@@ -699,9 +700,9 @@ Public Class ReportGeneration
                                         .Rtf = RTF_Subs.FixEnDashAndOther_RE_Problems(RTF_Subs.MakeRTF(Contents))
                                         .SelectAll()
                                         If Preferences.iUseReportOptionsFont = True Then
-                                            .SelectionFont = New Font(Preferences.iFontName, Preferences.iFontSize)
-                                        Else
                                             .SelectionFont = New Font(GlobalVars.goReportOpts.ContentsOptions.FontName, GlobalVars.goReportOpts.ContentsOptions.FontSize)
+                                        Else
+                                            .SelectionFont = New Font(Preferences.iFontName, Preferences.iFontSize)
                                         End If
 
                                     End If

@@ -49,6 +49,29 @@ Public Class FormsTests
     End Sub
 
     <Fact>
+    Public Sub LandscapeReportsContentsSpanTheLandscapePage()
+        Dim Work, Projects As Integer
+        Dim FileName As String = NewSampleFile(Work, Projects)
+        OpenInMainForm(FileName)
+        goReportOpts.ReportScope = ReportOptions.ReportScopes.All
+        goReportOpts.IncludeContents = True
+        goReportOpts.PageLayout.Landscape = True
+        Try
+            Dim Wizard As New frmReportWizard
+            Wizard.EnumAvailableWordProcessors()
+            CallMember(Wizard, "GenerateRTF")
+
+            ' The contents' cells run between the margins across the page's long side.
+            With goReportOpts.PageLayout
+                Dim Width As Integer = CInt((.PageHeight - (.LeftMargin + .RightMargin + goReportOpts.ContentsOptions.Indent)) * 1440)
+                Assert.Contains("\trwWidth" & Width & "\", File.ReadAllText(Path.ChangeExtension(FileName, ".rtf")))
+            End With
+        Finally
+            goReportOpts.PageLayout.Landscape = False
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ReportWithEnforcedFontHoldsTheContentsAndTheirStyles()
         Dim Work, Projects As Integer
         Dim FileName As String = NewSampleFile(Work, Projects)
