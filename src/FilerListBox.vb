@@ -330,8 +330,8 @@ Public Class FilerListBox
             End If
         End If
         If newParentID <> -1 Then
-            Dim newRTFTemplateID As String = FilerDB.GetTemplateForChildren(newParentID)
             If Not IsNothing(FilerDB) Then
+                Dim newRTFTemplateID As String = FilerDB.GetTemplateForChildren(newParentID)
                 If e.Data.GetDataPresent(DataFormats.Rtf) Then
                     rtfContents = RTF_Subs.MakeRTF(e.Data.GetData(DataFormats.Rtf).ToString)
                 ElseIf e.Data.GetDataPresent(DataFormats.UnicodeText) Then
@@ -818,8 +818,7 @@ Public Class FilerListBox
     ''' <summary>
     ''' Returns the ID to select after removing the row with ID, or -1 when the ID is absent or the
     ''' list becomes empty. Indexes are checked after Remove has shifted the rows. With five rows,
-    ''' deleting index 3 or 4 returns the ID now at index 3. Deleting index 1 returns the ID of the
-    ''' last row.
+    ''' deleting index 1 returns the ID now at index 1, and deleting index 4 the ID now at index 3.
     ''' </summary>
     Public Function Delete(ByVal ID As Integer) As Integer
         ' returns the ID of the item to select after the current one is deleted.
@@ -831,7 +830,7 @@ Public Class FilerListBox
                 itm = CType(.Item(i), FilerListItem)
                 If itm.ID = ID Then
                     .Remove(itm)
-                    If i = lstList.Items.Count - 1 Then
+                    If i < lstList.Items.Count Then
                         Return (CType(.Item(i), FilerListItem).ID)
                     Else
                         If lstList.Items.Count > 0 Then

@@ -54,16 +54,14 @@ Module GraphicsSubs
 
         With g
             ' Each pass moves one pixel further in on every side. With a width of 100, depth 0
-            ' covers x 1 to 98 and depth 1 covers x 2 to 97. A PaddingDepth of zero or less draws
-            ' no rings.
+            ' covers Rect.X + 1 to Rect.X + 98 and depth 1 covers Rect.X + 2 to Rect.X + 97. A
+            ' PaddingDepth of zero or less draws no rings.
             For Depth = 0 To PaddingDepth - 1
                 X = Depth + 1
                 Y = X
                 W = X * 2 + 1
                 H = W
-                ' Ring positions are counted from the Graphics origin rather than from
-                ' Rect.Location, so they line up with the border only when Rect starts at 0,0.
-                .DrawRectangle(P, X, Y, Rect.Width - W, Rect.Height - H)
+                .DrawRectangle(P, Rect.X + X, Rect.Y + Y, Rect.Width - W, Rect.Height - H)
             Next
         End With
         P.Dispose()

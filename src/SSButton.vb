@@ -171,6 +171,7 @@ Public Class SSButton
             End If
 
             DrawText(g)
+            g.Dispose() : p.Dispose() : b.Dispose()
         Catch ex As System.Exception
 
         End Try

@@ -616,7 +616,7 @@ Public Class Templates
             ' still to be visited.
             For i As Integer = Me.Fields.Count - 1 To 0 Step -1
                 If Me.Fields.Item(i).Deleted Then
-                    Me.Fields.Remove(Me.Fields.Item(i).Name)
+                    Me.Fields.Remove(i)
                 End If
             Next
         End Sub

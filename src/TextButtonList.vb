@@ -179,6 +179,7 @@ Public Class TextButtonList
             NewButton.FaceColor2 = mButtonFaceColor2
             NewButton.SelectedFaceColor = mButtonSelectedFaceColor
             NewButton.SelectedFaceColor2 = mButtonSelectedFaceColor2
+            NewButton.Tag = Tag
 
             mButtons.Add(NewButton, Name, Nothing, Nothing)
         End If
@@ -355,7 +356,9 @@ Public Class TextButtonList
 
     Public Property SelectedIndex() As Int32
         Set(ByVal NewSelectedIndex As Int32)
-            ' Every highlight is cleared first, so at most one button shows as selected.
+            ' Every highlight and the selection are cleared first, so at most one button shows as
+            ' selected, and none after -1 or on an empty list.
+            mSelectedIndex = -1
             If Count() > 0 Then
                 For X As Integer = 0 To mButtons.Count - 1
                     If CType(mButtons.Items(X), TextButton).Selected Then
@@ -476,7 +479,7 @@ Public Class TextButtonList
             With CType(mButtons.Items(X), TextButton)
                 .Top = TempTop
                 .Index = X
-                TempTop = TempTop + .Height
+                TempTop = TempTop + .Height + mSpaceBetweenButtons
             End With
         Next
 

@@ -287,7 +287,9 @@ Public Class frmFindAll
       btnClose.Text = "Close"
       Me.Cursor = Cursors.Default
       frmMain.SetStatusText("Press F1 for Help.")
-      If lstResults.Rows.Count = 0 Then
+      If ErrorText <> "" Then
+        MsgBox(ErrorText)
+      ElseIf lstResults.Rows.Count = 0 Then
         MsgBox("No matching text was found.")
       End If
     End With
