@@ -1274,6 +1274,11 @@ Public Class ReportGeneration
                 GlobalVars.UpdateProgress(idx)
                 sContents = CStr(RS.Rows(idx).Item(2))
                 sTemplateName = CStr(RS.Rows(idx).Item(3))
+                ' A template that the file no longer holds is reported as plain contents.
+                If sTemplateName <> "" AndAlso IsNothing(fDB.GetTemplate(sTemplateName, Templates.TemplateLocations.LocalDB, sTemplateRTF)) Then
+                    sTemplateName = ""
+                    RS.Rows(idx).Item(3) = ""
+                End If
                 If sTemplateName = "" Then
                     With GlobalVars.goReportOpts.ContentsOptions
                         sContents = EnforceFontSettings(.EnforceOptions, sContents, .FontName, .FontSize, sTemplateName, 0)

@@ -49,6 +49,29 @@ Public Class FormsTests
     End Sub
 
     <Fact>
+    Public Sub ReportOfAnArticleWhoseTemplateIsGoneHoldsItsContents()
+        Dim Work, Projects As Integer
+        Dim FileName As String = NewSampleFile(Work, Projects)
+        Dim Main As frmMain = OpenInMainForm(FileName)
+        Dim ErrStr As String = ""
+        Dim Meeting As New Templates.Template
+        Meeting.TemplateName = "Meeting"
+        Meeting.Fields.Add("Notes")
+        Meeting.DefaultField = 0
+        Assert.True(Main.fDB.AddTemplate(Meeting, Templates.TemplateLocations.LocalDB, -1, ErrStr), ErrStr)
+        Assert.True(Main.AttachTemplate(Projects, "Meeting", -1, ErrStr), ErrStr)
+        ' The file still names the template on the article, but no longer holds it.
+        Main.fDB.ExecuteNonQuery("DELETE FROM Templates", ErrStr)
+        goReportOpts.ReportScope = ReportOptions.ReportScopes.All
+        goReportOpts.IncludeContents = True
+
+        Dim Wizard As New frmReportWizard
+        Wizard.EnumAvailableWordProcessors()
+        CallMember(Wizard, "GenerateRTF")
+        Assert.Contains("projects notes", File.ReadAllText(Path.ChangeExtension(FileName, ".rtf")))
+    End Sub
+
+    <Fact>
     Public Sub LandscapeReportsContentsSpanTheLandscapePage()
         Dim Work, Projects As Integer
         Dim FileName As String = NewSampleFile(Work, Projects)
