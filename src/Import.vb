@@ -379,7 +379,7 @@ Module Import
         End If
         mImportErrLog = New System.IO.StreamWriter(fDB.FileInfo.Folder + "\Import Error Log.txt")
         If Not IsNothing(mFile) Then
-            ' The first line of an export is its format header and is discarded. A plain file has none.
+            ' An export's first line is its format header and is discarded; a plain file has none.
             If Not IgnoreLevel Then TextLine = mFile.ReadLine()
             frmMain.Cursor = Cursors.WaitCursor
             fDB.BeginTransaction()
